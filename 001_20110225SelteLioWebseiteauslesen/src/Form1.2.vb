@@ -7,33 +7,41 @@ Partial Public Class Form1
     ''' <summary>
     ''' These are the prefixes of the per-plant data file names.
     ''' </summary>
-    Public id_H As Integer
-    Public id_I1 As Integer
-    Public id_I2 As Integer
+    Public id_H As Integer = 1596
+    Public id_I1 As Integer = 1675
+    Public id_I2 As Integer = 1665
 
-    Public Ertragswerte_H() As Double
-    Public Ertragswerte_I1() As Double
-    Public Ertragswerte_I2() As Double
+    Public Ertragswerte_H(32) As Double
+    Public Ertragswerte_I1(32) As Double
+    Public Ertragswerte_I2(32) As Double
 
     Public DatenfileFehlt As Boolean
 
     ''' <summary>
     ''' This needs at least six entries: three month sums, then three daily values.
     ''' </summary>
-    Public NotifyWerte() As Double
+    Public NotifyWerte(5) As Double
     ''' <summary>
     ''' Indexed by month - 1. Each entry is a percentage of erwart_*, divided by 100 where used.
     ''' </summary>
-    Public verteil() As Double
-    Public erwart_h As Double
-    Public erwart_i1 As Double
-    Public erwart_i2 As Double
+    Public verteil() As Double = {3, 5, 8, 11, 13, 13, 13, 12, 9, 7, 3.5, 2.5}
+    Public erwart_h As Double = 950
+    Public erwart_i1 As Double = 950
+    Public erwart_i2 As Double = 950
 
     ''' <summary>
     ''' Used from index 1 to kwAZ; index 0 is never read.
     ''' </summary>
     Public kw() As Korrekturwerte
     Public kwAZ As Integer
+
+    Public Structure Korrekturwerte
+        Public t As Integer
+        Public m As Integer
+        Public j As Integer
+        Public a As String
+        Public w As Double
+    End Structure
 
     ''' <summary>
     ''' Holds Home's month sum from the last Tagesgrafik run.

@@ -6,9 +6,9 @@ Partial Public Class Form1
     Public ErtragswerteM_H() As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
     Public ErtragswerteM_I1() As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
     Public ErtragswerteM_I2() As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
-    Public VorjahrErtragswerteM_H() As Double 'Monateswerte des Vorjahres für jeden Anlage 
-    Public VorjahrErtragswerteM_I1() As Double 'Monateswerte des Vorjahres  für jeden Anlage 
-    Public VorjahrErtragswerteM_I2() As Double 'Monateswerte des Vorjahres  für jeden Anlage 
+    Public VorjahrErtragswerteM_H(12) As Double 'Monateswerte des Vorjahres für jeden Anlage 
+    Public VorjahrErtragswerteM_I1(12) As Double 'Monateswerte des Vorjahres  für jeden Anlage 
+    Public VorjahrErtragswerteM_I2(12) As Double 'Monateswerte des Vorjahres  für jeden Anlage 
     Public Aktualisierungsstand_H As Date
     Public Aktualisierungsstand_I1 As Date
     Public Aktualisierungsstand_I2 As Date
@@ -17,7 +17,7 @@ Partial Public Class Form1
     ''' Indexed as (plant 1..3, month 1..12). 0 means the daily sum is above the monthly value, 1
     ''' means within 0.5 kWh, and 2 means below.
     ''' </summary>
-    Public Datenkonsistenz(,) As Integer
+    Public Datenkonsistenz(3, 12) As Integer
 
     Private d As Boolean
 

@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public WebStatus As String
+    Public WebStatus As String = "Idle"
     Public Status As String
     Public Daten As String
 
@@ -19,7 +19,7 @@ Partial Public Class Form1
     Friend WithEvents Button11 As System.Windows.Forms.Button
     Friend WithEvents dayBox As System.Windows.Forms.TextBox
     Friend WithEvents Button10 As System.Windows.Forms.Button
-    Friend WithEvents pellarexPVLogBox As System.Windows.Forms.CheckBox
+    Friend WithEvents integoPVLogBox As System.Windows.Forms.CheckBox
 
 #Region "DocumentCompleted"
     ''' <summary>
@@ -36,7 +36,7 @@ Partial Public Class Form1
                 getFromPVLog(51, 1596)
                 ' When checked, a second getFromPVLog call runs and the Pellarex login is skipped,
                 ' so the next load starts at the Suedhang login step.
-                If pellarexPVLogBox.Checked Then
+                If integoPVLogBox.Checked Then
                     getFromPVLog(149, 1665)
                     Status = "Suedhang: Loginseite angefordert"
                 Else

@@ -1,8 +1,9 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public WebStatus As String
+    Public WebStatus As String = "Idle"
     Public Status As String
+    Public Daten As String
 
     Private Sub Navigate(ByVal address As String)
 

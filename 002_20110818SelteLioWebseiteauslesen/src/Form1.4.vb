@@ -1,19 +1,19 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Public id_H, id_I1, id_I2 As Integer
-    Public Ertragswerte_H(), Ertragswerte_I1(), Ertragswerte_I2() As Double
+    Public id_H As Integer = 1596, id_I1 As Integer = 1675, id_I2 As Integer = 1665
+    Public Ertragswerte_H(32), Ertragswerte_I1(32), Ertragswerte_I2(32) As Double
     Public DatenfileFehlt As Boolean
     ''' <summary>
     ''' Indices 0 to 2 hold the monthly sums and 3 to 5 the single-day yields of H, I1 and I2.
     ''' </summary>
-    Public NotifyWerte() As Double
+    Public NotifyWerte(5) As Double
     ''' <summary>
     ''' Indexed by month - 1, holding each month's share of the yearly expectation in percent, so
     ''' twelve entries are needed.
     ''' </summary>
-    Public verteil() As Double
-    Public erwart_h, erwart_i1, erwart_i2 As Double
+    Public verteil() As Double = {3, 5, 8, 11, 13, 13, 13, 12, 9, 7, 3.5, 2.5}
+    Public erwart_h As Double = 950, erwart_i1 As Double = 950, erwart_i2 As Double = 950
     ''' <summary>
     ''' Read from index 1 to kwAZ; index 0 is never used.
     ''' </summary>

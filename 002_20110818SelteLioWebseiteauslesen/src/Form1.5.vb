@@ -10,13 +10,13 @@ Partial Public Class Form1
     ''' <summary>
     ''' Must hold index 12. These are filled only while building the rolling total.
     ''' </summary>
-    Public VorjahrErtragswerteM_H(), VorjahrErtragswerteM_I1(), VorjahrErtragswerteM_I2() As Double
+    Public VorjahrErtragswerteM_H(12), VorjahrErtragswerteM_I1(12), VorjahrErtragswerteM_I2(12) As Double
     Public Aktualisierungsstand_H, Aktualisierungsstand_I1, Aktualisierungsstand_I2 As Date  'Aktualisierungsstand der Website
     ''' <summary>
     ''' Index 1–3 is the plant column H, I1, I2, matching sub-items 1–3 of both lists, and index 0
     ''' is not used.
     ''' </summary>
-    Public Datenkonsistenz(,) As Integer     '(3,12)Array zum Speichern der Info, ob die Arraywerte im *_m.txt File mit denen aus den *_*_m.txt Daten übereinstimmen
+    Public Datenkonsistenz(3, 12) As Integer     '(3,12)Array zum Speichern der Info, ob die Arraywerte im *_m.txt File mit denen aus den *_*_m.txt Daten übereinstimmen
     '0 bedeutet inkonsistent in *_m.txt; 1 bedeutet andere Datenquelle fehlt; 2 bedeutet inkonsistent in *_*_m.txt
     Private Sub Monatsgrafik()
         Dim monatswertH, monatswertI1, monatswertI2 As Double       'die gerechneten monatlichen spezifischen Erträge

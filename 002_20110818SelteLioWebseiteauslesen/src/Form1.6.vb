@@ -4,6 +4,8 @@ Imports System.Text
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Public arguments() As String
+
     ''' <summary>
     ''' Acts only when monthBox shows yesterday's month. Otherwise the status labels and tray icon
     ''' stay as they were, but the tooltip text is still rebuilt.
@@ -191,7 +193,7 @@ Partial Public Class Form1
         Application.Exit()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Anlage = 1
         RadioButton4.Checked = True
 
@@ -340,7 +342,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         My.Settings.Aktualisierung = CheckBox1.Checked
         My.Settings.Speicherort = saveLocation.Text
         ' Without manual edits, the current counter and today's date are stored for the selected

@@ -24,9 +24,9 @@ Partial Public Class Form1
     Friend WithEvents Label28 As System.Windows.Forms.Label
     Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
 
-    Public Minutenwerte_H() As Double
-    Public Minutenwerte_I1() As Double
-    Public Minutenwerte_I2() As Double
+    Public Minutenwerte_H(1500) As Double
+    Public Minutenwerte_I1(1500) As Double
+    Public Minutenwerte_I2(1500) As Double
     Public IstWertError As Boolean
     ' ergänzend zum Ursprungsprojekt:
     Public Zaehlerheute_h As Double

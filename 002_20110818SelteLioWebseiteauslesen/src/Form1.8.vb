@@ -9,7 +9,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Shared by all three series of the compare chart and refilled for each day.
     ''' </summary>
-    Public Minutenvergleich() As Double
+    Public Minutenvergleich(1500) As Double
 
     Public loggerstand_changed As Boolean '=True wenn der Loggerstand der Aktuellen Tabelle geändert wurde
 
@@ -604,11 +604,11 @@ Partial Public Class Form1
     End Function
 
     Public Structure Korrekturwerte
-        Public Tag As Integer
-        Public Monat As Integer
-        Public Jahr As Integer
-        Public Anlagenname As String
-        Public Wert As Double
+        Public t As Integer
+        Public m As Integer
+        Public j As Integer
+        Public a As String
+        Public w As Double
     End Structure
 
 End Class
