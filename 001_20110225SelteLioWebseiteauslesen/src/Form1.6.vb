@@ -100,7 +100,7 @@ Partial Public Class Form1
     Private Sub getMinFromPVLog(ByVal anlage As Integer, ByVal id As Integer)
         Dim tag As New Date(CInt(yearBox.Text), CInt(monthBox.Text), CInt(dayBox.Text))
         Dim req = Net.WebRequest.Create("http://www.pv-log.com/Anlage/" & anlage & ".php?File=min_day.js&Datum=" & tag.ToString("dd.MM.yyyy"))
-        Dim tabelle As String = "PV-Log " & anlage & vbLf & "Minutenwerte" & vbLf & "--------" & vbLf & "Stunde; Minute; Tag; Monat; Jahr; Leistung in W" & vbLf
+        Dim tabelle As String = "PV-Log " & anlage & vbLf & "Minutenwerte" & vbLf & "--------" & vbLf & "Zeit; Tag; Monat; Jahr; Leistung in W" & vbLf
         Using sr As New StreamReader(req.GetResponse.GetResponseStream)
             While Not sr.EndOfStream
                 Dim dumy = sr.ReadLine().Replace("da[dx++]=""", "").Replace("""", "").Split({":"c, "|"c})
