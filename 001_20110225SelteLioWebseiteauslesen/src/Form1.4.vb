@@ -263,19 +263,19 @@ Partial Public Class Form1
         Browser.Credentials = New NetworkCredential("root", "root")
         If RadioButton1.Checked Then ' Home
             Try
-                ErgebnisGefunden = My.Computer.Network.Ping("192.168.178.80")
+                ErgebnisGefunden = My.Computer.Network.Ping(My.Settings.LoggerHome)
             Catch ex As Exception
             End Try
             If ErgebnisGefunden Then
-                Text = Browser.DownloadString("http://192.168.178.80/cgi-bin/menu.cgi?mode=data")
+                Text = Browser.DownloadString("http://" & My.Settings.LoggerHome & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
                 Return 0.0
             End If
         ElseIf RadioButton2.Checked Then ' Pellarex
-            ErgebnisGefunden = My.Computer.Network.Ping("192.168.76.9")
+            ErgebnisGefunden = My.Computer.Network.Ping(My.Settings.LoggerPellarex)
             If ErgebnisGefunden Then
-                Text = Browser.DownloadString("http://192.168.76.9/cgi-bin/menu.cgi?mode=data")
+                Text = Browser.DownloadString("http://" & My.Settings.LoggerPellarex & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
                 Return 0.0

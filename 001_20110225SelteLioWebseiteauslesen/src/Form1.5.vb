@@ -7,7 +7,7 @@ Partial Public Class Form1
   Inherits System.Windows.Forms.Form
 
 
-  Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
     Static first As Boolean = True ' solange das Flag gesetzt ist, wird der Intervall der Timer3-Aktivitäten auf die vorgegebene Zeit gesetzt
     Static Stichzaehler_I1_alt As Double = 0
     Static Stichzeit_I1_alt As Date
@@ -101,7 +101,7 @@ Partial Public Class Form1
     End If
 
   End Function
-  Private Sub Timer4_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Timer4_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer4.Tick
     Static first4 As Boolean = True
     Dim Stand_h_1700 As Double
     If first4 Then
@@ -133,7 +133,7 @@ Partial Public Class Form1
     End If
   End Sub
 
-  Private Sub TextBox10_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub TextBox10_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox10.Leave
     ' The interval is in seconds with a minimum of 10; smaller entries are reset to 10 and the
     ' timer is not changed.
     If Val(TextBox10.Text) >= 10 Then
@@ -263,7 +263,7 @@ Partial Public Class Form1
     End If
   End Sub
 
-  Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
     Dim TageImMonat As Integer = Date.DaysInMonth(yearBox.Text, monthBox.Text)
     Dim wertInt As Int32 = CInt(dayBox.Text)
     ' Day 1 wraps around to the last day of the displayed month.
@@ -277,7 +277,7 @@ Partial Public Class Form1
     statusBox.Text = ""
   End Sub
 
-  Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
     Dim TageImMonat As Integer = Date.DaysInMonth(yearBox.Text, monthBox.Text)
     Dim wertInt As Int32 = CInt(dayBox.Text)
     ' The last day of the month wraps around to day 1.
@@ -290,7 +290,7 @@ Partial Public Class Form1
     statusBox.Text = ""
   End Sub
 
-  Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles minuteRefreshButton.Click
     Dim datum As Date  ' datum.day, datum.month, datum.year als Ausgangsdatum für die Färfrage der Minutenwerte
     If WebStatus = "Idle" Then
       minuteRefreshButton.Enabled = False ' solange die Minutenwerte nicht da sind, diesen Button deaktivieren
@@ -343,6 +343,7 @@ Partial Public Class Form1
   End Sub
 
   Private Sub MinutenwerteAnzeigen()
+    DatenfileFehlt = False
     Minutenwerte_EinlesenAusFile()
 
     If DatenfileFehlt And CheckBox2.Checked Then
@@ -403,7 +404,7 @@ Partial Public Class Form1
     End Try
   End Sub
 
-  Private Sub TextBox11_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub TextBox11_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dayBox.Leave
     Dim TageImMonat As Integer = Date.DaysInMonth(yearBox.Text, monthBox.Text)
     Dim localvar As Integer = CInt(dayBox.Text)
     If localvar < 1 Or Val(dayBox.Text) > TageImMonat Then
@@ -411,7 +412,7 @@ Partial Public Class Form1
     End If
   End Sub
 
-  Private Sub TextBox11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+  Private Sub TextBox11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dayBox.KeyDown
 
     If e.KeyCode = Keys.Enter Then
       e.SuppressKeyPress = True
@@ -423,11 +424,11 @@ Partial Public Class Form1
     End If
   End Sub
 
-  Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
     Grafikaktualisierung()
   End Sub
 
-  Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
     Dim TageImMonat As Integer = Date.DaysInMonth(yearBox.Text, monthBox.Text)
     Dim xsicher As String
 
@@ -484,7 +485,7 @@ Partial Public Class Form1
   End Sub
 
 
-  Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
     ' Hides the form and leaves only the tray icon visible.
     NotifyIcon1.Visible = False
     Me.Visible = False
@@ -492,7 +493,7 @@ Partial Public Class Form1
   End Sub
 
 
-  Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.CheckedChanged
     ' The buttons are kept exclusive by hand. Unchecking the others fires their handlers before
     ' Anlage is set here, so the final value is this button's index (1 to 3), or 0 when none is
     ' checked.
@@ -505,7 +506,7 @@ Partial Public Class Form1
     End If
   End Sub
 
-  Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
     If RadioButton5.Checked = True Then ' wenn dieser Button gedrückt wurde (also checked wird), dann..
       RadioButton4.Checked = False ' dann bitte alle weiteren Button unchecked setzen
       RadioButton6.Checked = False
@@ -515,7 +516,7 @@ Partial Public Class Form1
     End If
   End Sub
 
-  Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.CheckedChanged
     If RadioButton6.Checked = True Then ' wenn dieser Button gedrückt wurde (also checked wird), dann..
       RadioButton5.Checked = False ' dann bitte alle weiteren Button unchecked setzen
       RadioButton4.Checked = False

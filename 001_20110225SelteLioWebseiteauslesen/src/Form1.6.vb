@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Microsoft.VisualBasic.FileIO
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -19,6 +20,11 @@ Partial Public Class Form1
     Public Zaehlerheute_I1 As Double
     Public Zaehlerstand_I1 As Double
     Public Stichzeit_I1 As Date
+
+    ''' <summary>
+    ''' Shared by all three series of the compare chart and refilled for each day.
+    ''' </summary>
+    Public Minutenvergleich(1500) As Double
 
     Private Sub Navigate(ByVal address As String)
 
@@ -136,5 +142,179 @@ Partial Public Class Form1
 
         Return myArray
     End Function
+
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker3.ValueChanged, DateTimePicker2.ValueChanged, DateTimePicker1.ValueChanged
+
+
+        ' Series are named by the picker text, so two equal days would add a second series of the
+        ' same name. A picker left on today counts as unused and may repeat another.
+        If (DateTimePicker1.Text = DateTimePicker2.Text And CDate(DateTimePicker1.Value) <> Today.Date) Or (DateTimePicker1.Text = DateTimePicker3.Text And CDate(DateTimePicker1.Value) <> Today.Date) Or (DateTimePicker3.Text = (DateTimePicker2.Text) And CDate(DateTimePicker2.Value) <> Today.Date) Then 'letztes Datum darf einem vorherigen Datum entsprechen, sofern es die ist, von welchem die Zeit angezeigt wird
+            MessageBox.Show("Fehler: Zwei gleiche Tage gewählt!")
+
+        Else
+            ' Only redraws when at least one slot holds a day other than today; otherwise the old
+            ' series remain.
+            If CDate(DateTimePicker1.Value) <> Today.Date Or CDate(DateTimePicker2.Value) <> Today.Date Or CDate(DateTimePicker3.Value) <> Today.Date Then
+
+                minuteCompareChart.Series.Clear()
+
+                minuteCompareChart.ChartAreas(0).AxisX.Title = "Zeit (Darstellbereich ein Tag ohne einige dunkle Nachtstunden)"
+                minuteCompareChart.ChartAreas(0).AxisY.Title = "Minutenerträge in kWh"
+
+                minuteCompareChart.Titles.Clear()
+                minuteCompareChart.Titles.Add("Vergleich verschiedener Tage")
+
+                minuteCompareChart.Titles(0).Font = New System.Drawing.Font("Arial", 16)
+                minuteCompareChart.Titles(0).Alignment = ContentAlignment.TopCenter
+
+                If CDate(DateTimePicker1.Value) <> Today.Date Then
+                    minuteCompareChart.Series.Add(DateTimePicker1.Text)
+                    minuteCompareChart.Series(DateTimePicker1.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
+                    DatenfileFehlt = False
+                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker1.Value), Anlage)
+                    ' Minutenvergleich is one shared buffer, so each day must be plotted here
+                    ' before the next read overwrites it. Indices 300 to 1200 give 901 points per
+                    ' series.
+                    For Punkte As Integer = 300 To 1200
+                        minuteCompareChart.Series(DateTimePicker1.Text).Points.AddY(Minutenvergleich(Punkte))
+                    Next
+                    minuteCompareChart.Series(DateTimePicker1.Text).Points.Invalidate()
+                End If
+
+
+                If CDate(DateTimePicker2.Value) <> Today.Date Then
+
+                    minuteCompareChart.Series.Add(DateTimePicker2.Text)
+                    minuteCompareChart.Series(DateTimePicker2.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
+
+                    DatenfileFehlt = False
+                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker2.Value), Anlage)
+                    For Punkte As Integer = 300 To 1200
+                        minuteCompareChart.Series(DateTimePicker2.Text).Points.AddY(Minutenvergleich(Punkte))
+                    Next
+                    minuteCompareChart.Series(DateTimePicker2.Text).Points.Invalidate()
+
+                End If
+
+                If CDate(DateTimePicker3.Value) <> Today.Date Then
+                    minuteCompareChart.Series.Add(DateTimePicker3.Text)
+                    minuteCompareChart.Series(DateTimePicker3.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
+
+                    DatenfileFehlt = False
+                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker3.Value), Anlage)
+
+                    For Punkte As Integer = 300 To 1200
+                        minuteCompareChart.Series(DateTimePicker3.Text).Points.AddY(Minutenvergleich(Punkte))
+
+                    Next
+                    minuteCompareChart.Series(DateTimePicker3.Text).Points.Invalidate()
+
+                End If
+
+            End If
+
+        End If
+
+    End Sub
+
+    Private Sub Minutenvergleich_EinlesenAusFile(ByVal Datum As Date, ByVal Anlage As Integer)
+
+        Dim DateiNamensanfang As String
+        Dim Jahr As String
+        Dim Monat As String
+        Dim Tag As String
+        Dim Korrekturwert As Double
+
+        Jahr = Datum.Year.ToString
+        ' No leading zeros, so 5 August 2011 gives "2011_8_5".
+        Monat = Datum.Month.ToString
+        Tag = Datum.Day.ToString
+
+        'Festlegen des Wechselrichternamens sowie der Korrketurfaktors
+        Select Case Anlage
+            Case 1
+                DateiNamensanfang = "1596_"
+                ' Column 5 is multiplied by this factor per inverter, e.g. a raw 10 for Anlage 1
+                ' plots as about 0.887.
+                Korrekturwert = 0.08873114463176575
+            Case 2
+                DateiNamensanfang = "1675_"
+                Korrekturwert = 0.03346720214190094
+            Case 3
+                DateiNamensanfang = "1665_"
+                Korrekturwert = 0.011899095668729176
+
+            Case Else
+                ' With Anlage 0 the path starts with "Fehler" and Korrekturwert stays 0, so every
+                ' point of that series is 0.
+                DateiNamensanfang = "Fehler"
+        End Select
+
+        '************************ Vor dem Einlesen Minutenvergleich auf 0 setzen! *********************************
+        For j As Integer = 0 To 1500
+            Minutenvergleich(j) = 0
+        Next
+
+        '************************Minutenvergleich einlesen, dabei nur gültige Einträge lesen (stunde > 0) *******************************************
+        If System.IO.File.Exists(saveLocation.Text & DateiNamensanfang & Jahr & "_" & Monat & "_" & Tag & "_min.txt") = True Then
+
+            Using MyReader As New TextFieldParser(saveLocation.Text & DateiNamensanfang & Jahr & "_" & Monat & "_" & Tag & "_min.txt")
+                MyReader.TextFieldType = FieldType.Delimited
+                MyReader.SetDelimiters(";")
+
+                Dim currentRow As String()
+                Dim counter As Integer
+
+                'Skippen der Kopfzeile
+                For counter = 1 To 4
+                    'If any lines are corrupt, report an error and continue parsing. 
+                    Try
+                        currentRow = MyReader.ReadFields()
+                    Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
+                        MsgBox("Line " & ex.Message & "is not valid and will be skipped.")
+                    End Try
+                Next
+
+                'Hintergrund Halbe las bis es data giebt...
+                counter = 1
+                While Not MyReader.EndOfData
+                    'Loop through all fields in the file. 
+                    'If any lines are corrupt, report an error and continue parsing. 
+                    Try
+                        currentRow = MyReader.ReadFields()
+                        If Val(currentRow(0)) > 0 Then
+                            If currentRow(5) <> "" Then
+                                Minutenvergleich(counter) = currentRow(5) * Korrekturwert
+                            Else
+                                Minutenvergleich(counter) = 0 ' wenn value leer sein soll
+                            End If
+                        End If
+                        counter = counter + 1
+                    Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
+                        MsgBox("Line " & ex.Message & "is not valid and will be skipped.")
+                    End Try
+
+                End While
+            End Using
+
+            Datenkorrektur()
+
+        Else
+            ' Callers set DatenfileFehlt to False before each call, so True afterwards means this
+            ' one day had no file.
+            DatenfileFehlt = True
+        End If
+
+    End Sub
+
+    'Am Anfang immer alle 3 Boxen im Vergeichsdiagramm mit dem heutigen Datum füllen, um zu sehen, daß dann, wenn man sie gleich lass, es Quatsch wäre!
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
+        ' Today marks a slot as unused. Each assignment can fire ValueChanged while the other
+        ' pickers still hold older days, and the Clear below removes what those redraws added.
+        DateTimePicker1.Text = Today.Date.ToString
+        DateTimePicker2.Text = Today.Date.ToString
+        DateTimePicker3.Text = Today.Date.ToString
+        minuteCompareChart.Series.Clear()
+    End Sub
 
 End Class

@@ -328,7 +328,7 @@ Partial Public Class Form1
 
         ElseIf WebStatus = "Logger" Then
             If Status = "Logger-Seite angefordert" Then
-                urlBox.Text = "http://192.168.178.80/cgi-bin/menu.cgi?mode=data"
+                urlBox.Text = "http://" & My.Settings.LoggerHome & "/cgi-bin/menu.cgi?mode=data"
                 Navigate(urlBox.Text)
 
                 Status = "Loginseite angefordert"

@@ -279,24 +279,24 @@ Partial Public Class Form1
         wclient.Credentials = New NetworkCredential("root", "root")
         If RadioButton1.Checked Then
             Try
-                Content = My.Computer.Network.Ping("192.168.178.80")
+                Content = My.Computer.Network.Ping(My.Settings.LoggerHome)
             Catch ex As System.Exception
             End Try
 
 
             If Content = True Then
-                Istwertseite = wclient.DownloadString("http://192.168.178.80/cgi-bin/menu.cgi?mode=data")
+                Istwertseite = wclient.DownloadString("http://" & My.Settings.LoggerHome & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
                 Return 0.0
             End If
 
         ElseIf RadioButton2.Checked Then
-            Content = My.Computer.Network.Ping("192.168.76.9")
+            Content = My.Computer.Network.Ping(My.Settings.LoggerPellarex)
 
 
             If Content = True Then
-                Istwertseite = wclient.DownloadString("http://192.168.76.9/cgi-bin/menu.cgi?mode=data")
+                Istwertseite = wclient.DownloadString("http://" & My.Settings.LoggerPellarex & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
                 Return 0.0

@@ -369,6 +369,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MinutenwerteAnzeigen()
+        DatenfileFehlt = False
         Minutenwerte_EinlesenAusFile() ' holt die Minutenwerte aus dem Minutenfile ab.
         ' With no data file and CheckBox2 checked, the chart shows only the date and a
         ' missing-file title, and no series.

@@ -91,6 +91,30 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("192.168.178.80")> _
+        Public Property LoggerHome() As String
+            Get
+                Return CType(Me("LoggerHome"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("LoggerHome") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("192.168.76.9")> _
+        Public Property LoggerPellarex() As String
+            Get
+                Return CType(Me("LoggerPellarex"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("LoggerPellarex") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("True")> _
         Public Property MinAktNurBeiVollstDaten() As Boolean
             Get
