@@ -397,10 +397,10 @@ Partial Public Class Form1
         javascript = ""
 
         ' Copy taken before Tagesgrafik loads the previous month into Ertragswerte_H. Index 0
-        ' stays unused.
+        ' stays unused; the day table holds the days 1 to 31.
         ReDim Ertragswerte_M_Copy(35)
 
-        For i = 1 To 35
+        For i = 1 To 31
             Ertragswerte_M_Copy(i) = Ertragswerte_H(i)
         Next i
 
@@ -427,12 +427,12 @@ Partial Public Class Form1
         Try
             ' Each upload has its own Try so a failed one does not skip the other. It shows a
             ' progress dialog, with a 5000 ms connection timeout.
-            My.Computer.Network.UploadFile(saveLocation.Text & "months.js", "ftp://home.mnet-online.de/months.js", "<ftp-user>", "<ftp-password>", True, 5000)
+            My.Computer.Network.UploadFile(saveLocation.Text & "months.js", My.Settings.FtpAdresse & "months.js", "<ftp-user>", "<ftp-password>", True, 5000)
         Catch exMonths As Exception
             MessageBox.Show("Exception: " & exMonths.Message)
         End Try
         Try
-            My.Computer.Network.UploadFile(saveLocation.Text & "days_hist.js", "ftp://home.mnet-online.de/days_hist.js", "<ftp-user>", "<ftp-password>", True, 5000)
+            My.Computer.Network.UploadFile(saveLocation.Text & "days_hist.js", My.Settings.FtpAdresse & "days_hist.js", "<ftp-user>", "<ftp-password>", True, 5000)
         Catch exDays As Exception
             MessageBox.Show("Exception: " & exDays.Message)
         End Try

@@ -410,9 +410,9 @@ Partial Public Class Form1
             out1.Close()
             month = ""
             ' Copies the reference month's days before Tagesgrafik loads the previous month.
-            ' Indices up to 35 need at least 36 entries.
+            ' The day table holds the days 1 to 31.
             Dim tempertrag_h(35) As Double
-            For i = 1 To 35
+            For i = 1 To 31
                 tempertrag_h(i) = Ertragswerte_H(i)
             Next
             monthBox.Text = ((Aktualisierungsstand_H.AddMonths(-1)).Month).ToString
@@ -438,13 +438,13 @@ Partial Public Class Form1
             Try
                 ' Each upload has its own Try, so a failed first upload still lets the second one
                 ' run. The timeout is 5000 ms.
-                My.Computer.Network.UploadFile(saveLocation.Text + "months.js", "ftp://home.mnet-online.de/months.js", "<ftp-user>", "<ftp-password>", True, 5000)
+                My.Computer.Network.UploadFile(saveLocation.Text + "months.js", My.Settings.FtpAdresse & "months.js", "<ftp-user>", "<ftp-password>", True, 5000)
             Catch ex As Exception
                 MessageBox.Show("Exception: " & ex.Message)
             End Try
 
             Try
-                My.Computer.Network.UploadFile(saveLocation.Text + "days_hist.js", "ftp://home.mnet-online.de/days_hist.js", "<ftp-user>", "<ftp-password>", True, 5000)
+                My.Computer.Network.UploadFile(saveLocation.Text + "days_hist.js", My.Settings.FtpAdresse & "days_hist.js", "<ftp-user>", "<ftp-password>", True, 5000)
             Catch ex As Exception
                 MessageBox.Show("Exception: " & ex.Message)
             End Try

@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' These arrays are sized so that days can be indexed 1 to 31, months 1 to 12, and minute
         ' slots 0 to 288.
@@ -131,7 +131,7 @@ Partial Public Class Form1
     End Sub
 
     'Verhalten beim Programmende
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'Diverse Einstellungen abspeichern
 
 
@@ -185,7 +185,7 @@ Partial Public Class Form1
         ' Without Save, the assignments above last only for this session.
         My.Settings.Save()
     End Sub
-    Private Sub saveLocation_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub saveLocation_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles saveLocation.Leave
         ' Paths are built by plain concatenation, such as "Korrekturwerte.txt", so the folder must
         ' end in a backslash.
         If saveLocation.Text.EndsWith("\") = False Then saveLocation.AppendText("\")

@@ -43,6 +43,18 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("ftp://home.mnet-online.de/")> _
+        Public Property FtpAdresse() As String
+            Get
+                Return CType(Me("FtpAdresse"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("FtpAdresse") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("")> _
         Public Property LogDatHome() As String
             Get
