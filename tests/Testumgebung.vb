@@ -87,4 +87,35 @@ Public Module Testumgebung
         Loop While Now < ende
     End Sub
 
+    ''' <summary>Der Ordner mit den gebauten Stand-ins (stubs/).</summary>
+    Public Function Stubs(ByVal pfad As String) As String
+        Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Testumgebung).Assembly.Location), "../../../../../stubs", pfad))
+    End Function
+
+    ''' <summary>Startet einen Stand-in-Dienst und wartet, bis er auf port Verbindungen annimmt.</summary>
+    Public Function DienstStarten(ByVal datei As String, ByVal argumente As String, ByVal port As Integer) As Process
+        Dim dienst = Process.Start(New ProcessStartInfo(datei, argumente) With {.UseShellExecute = False})
+        For versuch = 1 To 100
+            Try
+                Using verbindung As New Net.Sockets.TcpClient("127.0.0.1", port)
+                End Using
+                Exit For
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Return dienst
+    End Function
+
+    ''' <summary>Klickt einen Knopf wie ein Anwender: erst seine Registerkarte wählen, dann klicken.</summary>
+    Public Sub Klicken(ByVal knopf As Button)
+        Dim teil As Control = knopf
+        While teil IsNot Nothing
+            If TypeOf teil Is TabPage Then CType(teil.Parent, TabControl).SelectedTab = CType(teil, TabPage)
+            teil = teil.Parent
+        End While
+        knopf.PerformClick()
+        Warten()
+    End Sub
+
 End Module

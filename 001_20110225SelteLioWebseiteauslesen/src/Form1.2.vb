@@ -612,6 +612,8 @@ Partial Public Class Form1
             Ertragswerte_H = readFileToArray(id_H & s1, 32, 0, 3)
             Ertragswerte_I1 = readFileToArray(id_I1 & s1, 32, 0, 3)
             Ertragswerte_I2 = readFileToArray(id_I2 & s1, 32, 0, 3)
+            ' Day entries of Korrekturwerte.txt replace the days just read, as the gray cells claim.
+            Datenkorrektur()
         Catch ex As IO.FileNotFoundException
             DatenfileFehlt = True
         End Try

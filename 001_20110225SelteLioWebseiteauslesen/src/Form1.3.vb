@@ -3,9 +3,11 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     '*** Variablen für Auswertung ***
-    Public ErtragswerteM_H() As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
-    Public ErtragswerteM_I1() As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
-    Public ErtragswerteM_I2() As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
+    ' Sized from the start, because a day correction writes the month total before the first
+    ' year file is read.
+    Public ErtragswerteM_H(13) As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
+    Public ErtragswerteM_I1(13) As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
+    Public ErtragswerteM_I2(13) As Double 'Monateswerte für jeden Anlage vom gewuenschen Jahr
     Public VorjahrErtragswerteM_H(12) As Double 'Monateswerte des Vorjahres für jeden Anlage 
     Public VorjahrErtragswerteM_I1(12) As Double 'Monateswerte des Vorjahres  für jeden Anlage 
     Public VorjahrErtragswerteM_I2(12) As Double 'Monateswerte des Vorjahres  für jeden Anlage 

@@ -106,10 +106,11 @@ Partial Public Class Form1
 
         Tagesgrafik()
         Tagesvergleich()
+        ' Before Monatsgrafik, whose "Jahr" forecast reads Aktualisierungsstand_*.
+        AktualisierungPrüfen()
         Monatsgrafik()
         Monatsvergleich()
         MinutenwerteAnzeigen()
-        AktualisierungPrüfen()
 
         My.Settings.Reload()
         ' Setting Checked raises CheckedChanged only if the value changes, which can start or stop

@@ -210,7 +210,7 @@ Partial Public Class Form1
             'add the items to the ListView
             dayList.Items.AddRange(item)
 
-            For tag = 1 To 32
+            For tag = 0 To 32
                 ' Sub-item back colors are only drawn when UseItemStyleForSubItems is False, and
                 ' the Gainsboro marking below relies on that.
                 dayList.Items.Item(tag).UseItemStyleForSubItems = False
@@ -457,7 +457,7 @@ Partial Public Class Form1
             'add the items to the ListView
             dayCompareList.Items.AddRange(item)
 
-            For tag = 1 To 31
+            For tag = 0 To 31
                 dayCompareList.Items.Item(tag).UseItemStyleForSubItems = False
             Next
             dayCompareList.Items.Item(31).UseItemStyleForSubItems = True

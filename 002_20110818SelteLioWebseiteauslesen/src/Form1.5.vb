@@ -4,9 +4,10 @@ Partial Public Class Form1
 
     'Dimensionierung
     ''' <summary>
-    ''' Monthly totals at indexes 1–12.
+    ''' Monthly totals at indexes 1–12. Sized from the start, because a day correction writes the
+    ''' month total before the first year file is read.
     ''' </summary>
-    Public ErtragswerteM_H(), ErtragswerteM_I1(), ErtragswerteM_I2() As Double
+    Public ErtragswerteM_H(13), ErtragswerteM_I1(13), ErtragswerteM_I2(13) As Double
     ''' <summary>
     ''' Must hold index 12. These are filled only while building the rolling total.
     ''' </summary>
@@ -167,7 +168,9 @@ Partial Public Class Form1
         If Val(yearBox.Text) >= 2010 Then      'vorjahr untersuchen maximal möglich
             ' The year files are located through yearBox.Text, so the box is stepped back one year
             ' to read the previous year and must be restored at once. Every later line reads the
-            ' year from it again.
+            ' year from it again. The arrays are emptied first, so that a missing file of last year
+            ' leaves its months empty ("unbek.") instead of this year's values.
+            ReDim ErtragswerteM_H(13), ErtragswerteM_I1(13), ErtragswerteM_I2(13)
             yearBox.Text = (Val(yearBox.Text) - 1).ToString
             Call Datenwerte_Jahr_EinlesenAusFile()  'Vorjahr-Daten einlesen
             For iM = 1 To 12

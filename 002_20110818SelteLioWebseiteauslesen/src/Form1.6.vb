@@ -7,13 +7,13 @@ Partial Public Class Form1
     Public arguments() As String
 
     ''' <summary>
-    ''' Acts only when monthBox shows yesterday's month. Otherwise the status labels and tray icon
-    ''' stay as they were, but the tooltip text is still rebuilt.
+    ''' Acts only when monthBox and yearBox show yesterday's month. Otherwise the status labels and
+    ''' tray icon stay as they were, but the tooltip text is still rebuilt.
     ''' </summary>
     Private Sub AktualisierungPrüfen()
 
         'Kontrolle auf aktualisierte Werte
-        If Today.AddDays(-1).Month = Val(monthBox.Text) Then
+        If Today.AddDays(-1).Month = Val(monthBox.Text) And Today.AddDays(-1).Year = Val(yearBox.Text) Then
             'Prüfe Werte von hinten, nur oberste Anlage im Laufenden Monat gibt Datenstand IN Download Datum an
             For i = 31 To 1 Step -1
                 ' Values of 0.05 or below count as no data. Indices 31 down to 1 need at least 32
@@ -125,11 +125,11 @@ Partial Public Class Form1
 
         Tagesgrafik()
         Tagesvergleich()
+        ' Before Monatsgrafik, whose "Jahr" forecast reads Aktualisierungsstand_* set here.
+        AktualisierungPrüfen()
         Monatsgrafik()
         Monatsvergleich()
         MinutenwerteAnzeigen()
-
-        AktualisierungPrüfen()
 
         ' Reload drops unsaved in-memory setting changes. Setting CheckBox1 raises CheckedChanged,
         ' which may start a refresh and starts or stops Timer1.

@@ -290,6 +290,7 @@ Partial Public Class Form1
             Label29.Text = ""
 
             ' Restores the day shown before the run.
+            While WebStatus <> "Idle" : Application.DoEvents() : End While
             dayBox.Text = day_pocus
         End If
 
@@ -369,13 +370,13 @@ Partial Public Class Form1
 
         ' Series are named by the picker text, so two equal days would add a second series of the
         ' same name. A picker left on today counts as unused and may repeat another.
-        If (DateTimePicker1.Text = DateTimePicker2.Text And CDate(DateTimePicker1.Value) <> Today.Date) Or (DateTimePicker1.Text = DateTimePicker3.Text And CDate(DateTimePicker1.Value) <> Today.Date) Or (DateTimePicker3.Text = (DateTimePicker2.Text) And CDate(DateTimePicker2.Value) <> Today.Date) Then 'letztes Datum darf einem vorherigen Datum entsprechen, sofern es die ist, von welchem die Zeit angezeigt wird
+        If (DateTimePicker1.Text = DateTimePicker2.Text And DateTimePicker1.Value.Date <> Today.Date) Or (DateTimePicker1.Text = DateTimePicker3.Text And DateTimePicker1.Value.Date <> Today.Date) Or (DateTimePicker3.Text = (DateTimePicker2.Text) And DateTimePicker2.Value.Date <> Today.Date) Then 'letztes Datum darf einem vorherigen Datum entsprechen, sofern es die ist, von welchem die Zeit angezeigt wird
             MessageBox.Show("Fehler: Zwei gleiche Tage gewählt!")
 
         Else
             ' Only redraws when at least one slot holds a day other than today; otherwise the old
             ' series remain.
-            If CDate(DateTimePicker1.Value) <> Today.Date Or CDate(DateTimePicker2.Value) <> Today.Date Or CDate(DateTimePicker3.Value) <> Today.Date Then
+            If DateTimePicker1.Value.Date <> Today.Date Or DateTimePicker2.Value.Date <> Today.Date Or DateTimePicker3.Value.Date <> Today.Date Then
 
                 minuteCompareChart.Series.Clear()
 
@@ -388,7 +389,7 @@ Partial Public Class Form1
                 minuteCompareChart.Titles(0).Font = New System.Drawing.Font("Arial", 16)
                 minuteCompareChart.Titles(0).Alignment = ContentAlignment.TopCenter
 
-                If CDate(DateTimePicker1.Value) <> Today.Date Then
+                If DateTimePicker1.Value.Date <> Today.Date Then
                     minuteCompareChart.Series.Add(DateTimePicker1.Text)
                     minuteCompareChart.Series(DateTimePicker1.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
                     DatenfileFehlt = False
@@ -403,7 +404,7 @@ Partial Public Class Form1
                 End If
 
 
-                If CDate(DateTimePicker2.Value) <> Today.Date Then
+                If DateTimePicker2.Value.Date <> Today.Date Then
 
                     minuteCompareChart.Series.Add(DateTimePicker2.Text)
                     minuteCompareChart.Series(DateTimePicker2.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
@@ -417,7 +418,7 @@ Partial Public Class Form1
 
                 End If
 
-                If CDate(DateTimePicker3.Value) <> Today.Date Then
+                If DateTimePicker3.Value.Date <> Today.Date Then
                     minuteCompareChart.Series.Add(DateTimePicker3.Text)
                     minuteCompareChart.Series(DateTimePicker3.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
 
@@ -532,9 +533,9 @@ Partial Public Class Form1
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         ' Today marks a slot as unused. Each assignment can fire ValueChanged while the other
         ' pickers still hold older days, and the Clear below removes what those redraws added.
-        DateTimePicker1.Text = Today.Date.ToString
-        DateTimePicker2.Text = Today.Date.ToString
-        DateTimePicker3.Text = Today.Date.ToString
+        DateTimePicker1.Value = Today.Date
+        DateTimePicker2.Value = Today.Date
+        DateTimePicker3.Value = Today.Date
         minuteCompareChart.Series.Clear()
     End Sub
 

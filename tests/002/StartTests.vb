@@ -1,16 +1,19 @@
 Imports _2011_08_18_SelteLio_Webseite_auslesen
 Imports Einstellungen = _2011_08_18_SelteLio_Webseite_auslesen.My.MySettings
 
-Public Module Programm
+Friend Module Programm
     ''' <summary>Startet Form1 wie MyApplication, mit ordner als Speicherort.</summary>
-    Public Function Starten(ByVal ordner As String) As Form1
+    Public Function Starten(ByVal ordner As String, Optional ByVal einstellen As Action(Of Einstellungen) = Nothing) As Form1
         With Einstellungen.Default
-            .Reload()
+            For Each e As Configuration.SettingsProperty In .Properties
+                .Item(e.Name) = ComponentModel.TypeDescriptor.GetConverter(e.PropertyType).ConvertFromInvariantString(e.DefaultValue)
+            Next
             .Speicherort = ordner
             .MinimiertStarten = False
             .UploadHomeNachSonnenertrag = False
-            .Aktualisierung = False
-            .Standort = "unbekannt"
+            .LoggerHome = "127.0.0.1"
+            .LoggerPellarex = "127.0.0.1"
+            If einstellen IsNot Nothing Then einstellen(Einstellungen.Default)
             .Save()
         End With
         Dim f As New Form1
@@ -25,15 +28,30 @@ Public Class StartTests
     <Fact>
     Public Sub Start_zeigt_den_Monat_von_gestern()
         Dim ordner = NeuerDatenordner()
-        Beispieldaten(ordner)
+        Dim j = Gestern.Year, m = Gestern.Month
+        Daten(ordner, New Date(j - 1, 1, 1), Gestern)
+        ' Die dritte Anlage endet einen Tag früher (am Monatsersten: am Ersten).
+        Dim endeTV = Math.Max(1, Gestern.Day - 1)
+        Tagestabelle(ordner, 1665, j, m, Enumerable.Range(1, endeTV).ToDictionary(Function(t) t, Function(t) Wert(2, j, m, t)))
+        Dim vorgestern = Today.AddDays(-2)
+        If Today.Day > 2 Then Minuten(ordner, vorgestern)
         Dim f = Starten(ordner)
         Try
-            Console.WriteLine(f.Label1.Text & "|" & f.monthBox.Text & "|" & f.yearBox.Text)
-            For Each it As ListViewItem In f.dayList.Items
-                Console.WriteLine(String.Join(" | ", it.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)))
-            Next
-            Assert.Equal("Daten aktuell", f.Label1.Text)
-            Assert.Equal(Gestern.Month.ToString, f.monthBox.Text)
+            Assert.Equal(m & "|" & j, f.monthBox.Text & "|" & f.yearBox.Text)
+            Assert.Equal(33, f.dayList.Items.Count)
+            Assert.Equal(Z(Wert(0, j, m, Gestern.Day)), Zelle(f.dayList, Gestern.Day - 1, 1).Text)
+            Assert.Equal(Wert(1, j, m, Gestern.Day).ToString("####"), Zelle(f.dayCompareList, Gestern.Day - 1, 2).Text)
+            Assert.Equal(Ist(0, j, m).ToString("####"), Zelle(f.monthList, m - 1, 1).Text)
+            Assert.Equal(Ist(2, j, m).ToString("####"), Zelle(f.monthCompareList, m - 1, 3).Text)
+            If Today.Day > 2 Then MinutenGezeigt(f.minuteChart, vorgestern.Day)
+            Dim datum = Gestern.ToString("dd.MM.yyyy")
+            Dim tvAktuell = endeTV = Gestern.Day
+            Assert.Equal({datum, datum, New Date(j, m, endeTV).ToString("dd.MM.yyyy")}, {f.Label2.Text, f.Label7.Text, f.Label6.Text})
+            Assert.Equal({"aktuell", "aktuell", If(tvAktuell, "aktuell", "nicht aktuell")}, {f.Label8.Text, f.Label10.Text, f.Label9.Text})
+            Assert.Equal(If(tvAktuell, "Daten aktuell", "Daten teils aktuell"), f.Label1.Text)
+            ' Derselbe Monat des Vorjahres ändert den Stand nicht.
+            f.Button8.PerformClick()
+            Assert.Equal({datum, If(tvAktuell, "Daten aktuell", "Daten teils aktuell")}, {f.Label2.Text, f.Label1.Text})
         Finally
             f.Close()
         End Try
