@@ -142,4 +142,29 @@ Public Class ZaehlerTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Automatische_Aktualisierung_nach_dem_Start_und_stuendlich()
+        Dim ordner = NeuerDatenordner()
+        Dim dienst = DownloadTests.PortaleStarten(ordner)
+        Dim f = Starten(ordner, Sub(s) s.Aktualisierung = True)
+        Try
+            Assert.True(f.CheckBox1.Checked)
+            Assert.True(f.Timer1.Enabled)
+            ' Die Daten sind nicht aktuell: kurz nach dem Start läuft "Aktualisieren".
+            Assert.True(DownloadTests.WartenBis(Function() Not f.refreshButton.Enabled, 5))
+            Assert.True(DownloadTests.WartenBis(Function() f.WebStatus = "Idle" AndAlso f.refreshButton.Enabled))
+            Assert.Equal("Daten aktuell", f.Label1.Text)
+            Dim stuendlich = GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance)
+            stuendlich.Invoke(f.Timer1, {EventArgs.Empty})
+            Assert.True(f.refreshButton.Enabled)
+            f.Label1.Text = "Daten nicht aktuell"
+            stuendlich.Invoke(f.Timer1, {EventArgs.Empty})
+            Assert.False(f.refreshButton.Enabled)
+            Assert.True(DownloadTests.WartenBis(Function() f.WebStatus = "Idle" AndAlso f.refreshButton.Enabled))
+        Finally
+            f.Close()
+            DownloadTests.PortaleBeenden(dienst)
+        End Try
+    End Sub
+
 End Class

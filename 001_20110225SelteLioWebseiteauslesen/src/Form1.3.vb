@@ -249,7 +249,9 @@ Partial Public Class Form1
             ' year is read and copied, then the box is restored and the current year read again.
             ' Reading also reruns the consistency check. The final read is what leaves
             ' ErtragswerteM_* and Datenkonsistenz holding the shown year, so the copy must come
-            ' before it.
+            ' before it. The arrays are emptied first, so that a missing file of last year leaves
+            ' its months empty ("unbek.") instead of this year's values.
+            ReDim ErtragswerteM_H(13), ErtragswerteM_I1(13), ErtragswerteM_I2(13)
             yearBox.Text = (Val(yearBox.Text) - 1).ToString()
             Datenwerte_Jahr_EinlesenAusFile()
             For i = 1 To 12

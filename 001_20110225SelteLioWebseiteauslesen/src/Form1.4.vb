@@ -14,8 +14,8 @@ Partial Public Class Form1
 
         ' Letztes Updatedatum ermitteln (mit Bezug auf aktuellen Monat)
 
-        If Today.AddDays(-1).Month = Val(monthBox.Text) Then
-            ' Runs only when the shown month is yesterday's month; otherwise the status labels
+        If Today.AddDays(-1).Month = Val(monthBox.Text) And Today.AddDays(-1).Year = Val(yearBox.Text) Then
+            ' Runs only when the shown month and year are yesterday's; otherwise the status labels
             ' keep their previous state.
             For i = 31 To 1 Step -1
                 If Ertragswerte_H(i) > 0.05 Then

@@ -187,7 +187,7 @@ Public Class AnsichtenTests
         Dim ordner = NeuerDatenordner()
         Dim m = Gestern.Month, j = Gestern.Year - 1, g = Gestern.Day, laenge = Date.DaysInMonth(Gestern.Year, m)
         Tage(ordner, Gestern.Year, m, g, Function(k, t) 1)
-        ' Vorvorjahr voll, Vorjahr ohne den Monat m. Tagestabellen im Vorjahr: a zu groß (rot),
+        ' Vorvorjahr voll, Vorjahr ohne den Monat m. Tagestabellen im Vorjahr: a und m zu groß (rot),
         ' b zu klein (grün), c stimmt; sonst fehlen sie (Tagessumme 0: grün).
         Dim alt = Function(k As Integer, i As Integer) As Double
             Return (k + 1) * (20 + i)
@@ -202,10 +202,12 @@ Public Class AnsichtenTests
         Tage(ordner, j, a, 10, Function(k, t) wert(k, a) / 10 + 0.3)
         Tage(ordner, j, b, 10, Function(k, t) wert(k, b) / 10 - 0.3)
         Tage(ordner, j, c, 10, Function(k, t) wert(k, c) / 10)
+        Tage(ordner, j, m, Date.DaysInMonth(j, m), Function(k, t) 1)
         Dim f = Starten(ordner)
         Try
             Klicken(f.Button8)
-            Assert.Equal({m.ToString, j.ToString}, {f.monthBox.Text, f.yearBox.Text})
+            ' Der Stand bleibt der von gestern, obwohl der Monat m des Vorjahres bis zum Ende Daten hat.
+            Assert.Equal({m.ToString, j.ToString, Gestern.ToString("dd.MM.yyyy"), "Daten aktuell"}, {f.monthBox.Text, f.yearBox.Text, f.Label2.Text, f.Label1.Text})
             For i = 1 To 12
                 Dim monat = i
                 Dim w = Enumerable.Range(0, 3).Select(Function(k) wert(k, monat)).ToArray
@@ -214,7 +216,7 @@ Public Class AnsichtenTests
                 Assert.Equal(Spalten(name, w).Concat(Quoten(w).Select(AddressOf N)), Zeile(f.monthCompareList, i - 1))
                 Dim p = f.monthCompareChart.Series("Home/Pellarex").Points(i - 1)
                 Assert.Equal({w(0), Quoten(w)(0), w(2) / 84.04}, {p.XValue, p.YValues(0), f.monthChart.Series("Halle West").Points(i - 1).YValues(0)})
-                Dim farbe = If(i = a, "Red", If(i = c Or i = m, "", "LimeGreen"))
+                Dim farbe = If(i = a Or i = m, "Red", If(i = c, "", "LimeGreen"))
                 Assert.Equal(Enumerable.Repeat(farbe, 6), {f.monthList, f.monthCompareList}.SelectMany(Function(l) Enumerable.Range(1, 3).Select(Function(k) l.Items(monat - 1).SubItems(k).ForeColor.Name.Replace("WindowText", ""))))
             Next
             Dim s = Enumerable.Range(0, 3).Select(Function(k) Enumerable.Range(1, 12).Sum(Function(i) wert(k, i))).ToArray
@@ -229,6 +231,9 @@ Public Class AnsichtenTests
             Dim roll = Enumerable.Range(0, 3).Select(Function(k) (Enumerable.Range(1, 12).Sum(Function(i) If(i < m, wert(k, i), alt(k, i))) / KWp(k)).ToString("####0"))
             Assert.Equal({"Jahr", "kWh", "roll.", m.ToString, (j - 1).ToString, (m - 1).ToString, j.ToString}.Concat(roll), Zeile(f.monthList, 15))
             Gleich(Enumerable.Range(1, 12).Select(Function(i) wert(0, i) / 11.27), Y(f.monthChart, "Home"))
+            ' Ein Jahr weiter zurück fehlt das Vorjahr: roll. ist unbekannt.
+            Klicken(f.Button8)
+            Assert.Equal({"unbek.", "unbek.", "unbek."}, Zeile(f.monthList, 15).Skip(7))
         Finally
             f.Close()
         End Try
