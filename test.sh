@@ -13,7 +13,10 @@ export MONO_IOMAP=all LANG=de_DE.UTF-8 HOME=$(mktemp -d)
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe 2>/dev/null || ls /root/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/Tests*.dll; do
-  out=$(timeout 900 mono "$runner" "$dll" -parallel none -noshadow -noappdomain 2>&1); echo "$out" | grep -v "Gtk-WARNING\|fallback 'C' locale"
+  log=$(mktemp)
+  timeout 900 mono "$runner" "$dll" -parallel none -noshadow -noappdomain > "$log" 2>&1
+  pkill -f 'stubs/(Logger|Portale)/|pyftpdlib -i 127.0.0.1' || true
+  out=$(cat "$log"); echo "$out" | grep -v "Gtk-WARNING\|fallback 'C' locale"
   line=$(echo "$out" | grep -E "Total: [0-9]+" | tail -n 1)
   if [ -z "$line" ]; then failed=$((failed + 1)); continue; fi
   t=$(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/'); e=$(echo "$line" | sed -E 's/.*Errors: ([0-9]+).*/\1/')

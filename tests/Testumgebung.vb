@@ -107,6 +107,12 @@ Public Module Testumgebung
         Return dienst
     End Function
 
+    ''' <summary>Beendet einen Stand-in-Dienst und wartet, bis sein Port frei ist.</summary>
+    Public Sub DienstBeenden(ByVal dienst As Process)
+        If Not dienst.HasExited Then dienst.Kill()
+        dienst.WaitForExit()
+    End Sub
+
     ''' <summary>Klickt einen Knopf wie ein Anwender: erst seine Registerkarte wählen, dann klicken.</summary>
     Public Sub Klicken(ByVal knopf As Button)
         Dim teil As Control = knopf

@@ -32,7 +32,7 @@ Public Class ZaehlerTests
             Assert.Equal(9950.0, f.Zaehlerheute_h)
         Finally
             f.Close()
-            logger.Kill()
+            DienstBeenden(logger)
         End Try
     End Sub
 
@@ -52,7 +52,7 @@ Public Class ZaehlerTests
             Assert.StartsWith((50 - seit).ToString("###0.00") & "    (", f.Label20.Text)
         Finally
             f.Close()
-            logger.Kill()
+            DienstBeenden(logger)
         End Try
     End Sub
 
@@ -89,8 +89,8 @@ Public Class ZaehlerTests
             Assert.Equal("da[dx++]=""" & vor26.ToString("dd.MM.yyyy") & "|" & vor26.Day * 1000 & ";0000""", days(26))
             Assert.Equal(File.ReadAllText(ordner & "days_hist.js"), File.ReadAllText(Path.Combine(ftpOrdner, "days_hist.js")))
         Finally
-            logger.Kill()
-            ftp.Kill()
+            DienstBeenden(logger)
+            DienstBeenden(ftp)
         End Try
     End Sub
 
@@ -105,7 +105,7 @@ Public Class ZaehlerTests
         f.TextBox7.Text = "01.12.2011"
         f.TextBox9.Text = "4711,5"
         f.Close()
-        logger.Kill()
+        DienstBeenden(logger)
         Dim g As New Form1
         g.Show()
         Warten()

@@ -309,9 +309,9 @@ Partial Public Class Form1
       ' Fetches from the web if any of the three day files is missing. An unchecked CheckBox2
       ' forces a fetch even when all files exist.
       If Not file_vorhanden Or Not CheckBox2.Checked Then
-        datum.AddDays(CInt(dayBox.Text) - datum.Day)
-        datum.AddMonths(CInt(monthBox.Text) - datum.Month)
-        datum.AddYears(CInt(yearBox.Text) - datum.Year)
+        datum = datum.AddDays(CInt(dayBox.Text) - datum.Day)
+        datum = datum.AddMonths(CInt(monthBox.Text) - datum.Month)
+        datum = datum.AddYears(CInt(yearBox.Text) - datum.Year)
 
 
         ' With CheckBox2 checked, minute values are only requested for dates not later than the

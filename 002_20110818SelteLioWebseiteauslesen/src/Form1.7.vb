@@ -338,9 +338,9 @@ Partial Public Class Form1
                            File.Exists(saveLocation.Text & "1665_" & yearBox.Text.ToString & "_" & _
                            monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt")) _
                            Or Not CheckBox2.Checked Then ' Für die drei Geräte, wenn welche fehlen ladet dieser Prozess normal aus der Internetseite aktualisiert
-                aktDatum.AddDays(CInt(dayBox.Text) - aktDatum.Day) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen
-                aktDatum.AddMonths(CInt(monthBox.Text) - aktDatum.Month) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen
-                aktDatum.AddYears(CInt(yearBox.Text) - aktDatum.Year) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen
+                aktDatum = aktDatum.AddDays(CInt(dayBox.Text) - aktDatum.Day) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen
+                aktDatum = aktDatum.AddMonths(CInt(monthBox.Text) - aktDatum.Month) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen
+                aktDatum = aktDatum.AddYears(CInt(yearBox.Text) - aktDatum.Year) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen
                 If aktDatum.CompareTo(Aktualisierungsstand_H) <= 0 Or Not CheckBox2.Checked Then ' Kontrollieren, ob Minuten-Aktualisierung möglich, oder ausser Bereich
                     If WebStatus = "Idle" Then
                         ' Marks the web sequence as busy and disables refreshButton, so no second

@@ -5,19 +5,19 @@ Imports _2011_02_25_SelteLio_Webseite_auslesen
 Imports Chart = System.Windows.Forms.DataVisualization.Charting.Chart
 
 ''' <summary>
-''' Schließt jede Meldung (MessageBox, MsgBox) mit "xdotool key Return", bis sie weg ist, und merkt
-''' sich ihren Text. Der Zeitgeber läuft im Thread der Form, also auch in der Schleife der Meldung.
+''' Merkt sich den Text jeder Meldung (MessageBox, MsgBox) und schließt sie mit OK. Der Zeitgeber
+''' läuft im Thread der Form, also auch in der Schleife der Meldung; anders als "xdotool key Return"
+''' trifft er nie ein anderes Fenster, das auf demselben Display den Fokus hat.
 ''' </summary>
 Friend Class Meldungen
     Implements IDisposable
     Public ReadOnly Texte As New List(Of String)
-    Private ReadOnly gesehen As New HashSet(Of Form)
     Private WithEvents Uhr As New Timer With {.Interval = 500, .Enabled = True}
 
     Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
         For Each box In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType.Name = "MessageBoxForm").ToList
-            If gesehen.Add(box) Then Texte.Add(CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-            Process.Start("xdotool", "key Return").WaitForExit()
+            Texte.Add(CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+            box.DialogResult = DialogResult.OK
         Next
     End Sub
 

@@ -196,4 +196,23 @@ Public Class DownloadTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Minuten_Aktualisieren_nach_dem_letzten_Tagesstand_meldet_sich()
+        Dim ordner = NeuerDatenordner()
+        Beispieldaten(ordner)
+        Dim f = Starten(ordner)
+        Try
+            f.CheckBox2.Checked = True
+            f.monthBox.Text = Today.Month.ToString
+            f.yearBox.Text = Today.Year.ToString
+            f.dayBox.Text = Today.Day.ToString
+            Zeigen(f.minuteRefreshButton)
+            Dim gemeldet = Meldungen(Sub() f.minuteRefreshButton.PerformClick())
+            Assert.Equal({"Minutenwerte sind erst nach erfolgreicher Aktualisierung der Tageswerte für diesen Tag verfügbar"}, gemeldet)
+            Assert.Equal("Idle", f.WebStatus)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
