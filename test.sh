@@ -6,8 +6,9 @@ here=$(cd "$(dirname "$0")" && pwd)
 cd "$here"
 dotnet build Anlagenvergleich.sln -nologo -v q -clp:ErrorsOnly || exit 1
 if [ -z "${DISPLAY:-}" ]; then
-  Xvfb :97 -screen 0 1400x1000x24 >/dev/null 2>&1 &
-  xvfb=$!; export DISPLAY=:97; sleep 2
+  for n in $(seq 97 130); do [ -e /tmp/.X11-unix/X$n ] || [ -e /tmp/.X$n-lock ] || break; done
+  Xvfb :$n -screen 0 1400x1000x24 >/dev/null 2>&1 &
+  xvfb=$!; export DISPLAY=:$n; sleep 2
 fi
 export MONO_IOMAP=all LANG=de_DE.UTF-8 HOME=$(mktemp -d)
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe 2>/dev/null || ls /root/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)

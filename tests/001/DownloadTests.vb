@@ -2,71 +2,10 @@ Imports System.IO
 Imports System.Reflection
 Imports _2011_02_25_SelteLio_Webseite_auslesen
 
-''' <summary>
-''' Die Web-Abrufe (issue 6) gegen die Stand-ins: die Browser-Engine stubs/Browser
-''' (MONO_BROWSER_ENGINE=webkit) und den Portal-Server stubs/Portale, den jeder Test auf einem
-''' eigenen Port startet und über http_proxy anspricht; kein echter Host wird erreicht.
-''' </summary>
-Public Class DownloadTests
+''' <summary>Die Web-Abrufe dieses Teils; Server und Hilfen in tests/DownloadHilfen.vb.</summary>
+Partial Public Class DownloadTests
 
-    Private Const Konten As String = "KUNDENNUMMER_1:ZUGANGSCODE_1,CUSTOMER_NUMBER:ACCESS_CODE"
     Private Shared port As Integer = 18200
-
-    ''' <summary>Ertragsdatei für den Server: drei Anlagen, die letzten 400 Tage bis gestern.</summary>
-    Friend Shared Function Ertraege(ByVal ordner As String) As String
-        Dim datei = Path.Combine(ordner, "ertraege.txt")
-        Dim zeilen As New List(Of String)
-        For n = 400 To 1 Step -1
-            Dim tag = Today.AddDays(-n)
-            For Each a In {New With {.Id = 1596, .F = 1.0}, New With {.Id = 1675, .F = 1.3}, New With {.Id = 1665, .F = 0.8}}
-                zeilen.Add(a.Id & ";" & tag.ToString("yyyy-MM-dd") & ";" & (a.F * (8 + (tag.Day Mod 7) * 1.5 + tag.Month)).ToString("0.000", Globalization.CultureInfo.InvariantCulture))
-            Next
-        Next
-        File.WriteAllLines(datei, zeilen)
-        Return datei
-    End Function
-
-    ''' <summary>Startet den Server und leitet die Web-Abrufe dieses Prozesses zu ihm.</summary>
-    Friend Shared Function PortaleStarten(ByVal ordner As String, Optional ByVal konto As String = Konten) As Process
-        port += 1
-        Dim dienst = DienstStarten("mono", """" & Stubs("Portale/bin/Debug/net48/Portale.exe") & """ " & port & " """ & Ertraege(ordner) & """ " & konto, port)
-        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & port)
-        Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
-        Net.WebRequest.DefaultWebProxy = Net.WebRequest.GetSystemWebProxy()
-        Return dienst
-    End Function
-
-    Friend Shared Sub PortaleBeenden(ByVal dienst As Process)
-        Environment.SetEnvironmentVariable("http_proxy", Nothing)
-        Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", Nothing)
-        Net.WebRequest.DefaultWebProxy = Net.WebRequest.GetSystemWebProxy()
-        If Not dienst.HasExited Then dienst.Kill()
-        dienst.Dispose()
-    End Sub
-
-    ''' <summary>Wartet (mit laufender Nachrichtenschleife), bis bedingung gilt; höchstens sekunden.</summary>
-    Friend Shared Function WartenBis(ByVal bedingung As Func(Of Boolean), Optional ByVal sekunden As Integer = 60) As Boolean
-        Dim ende = Now.AddSeconds(sekunden)
-        While Now < ende
-            If bedingung() Then Return True
-            Warten(50)
-        End While
-        Return bedingung()
-    End Function
-
-    ''' <summary>Holt die Registerkarte mit c nach vorn (PerformClick wirkt nur auf sichtbare Knöpfe).</summary>
-    Friend Shared Sub Zeigen(ByVal c As Control)
-        Dim p = c.Parent
-        While p IsNot Nothing AndAlso Not TypeOf p Is TabPage
-            p = p.Parent
-        End While
-        If p IsNot Nothing Then CType(p.Parent, TabControl).SelectedTab = CType(p, TabPage)
-        Warten(100)
-    End Sub
-
-    Private Shared Function Datei(ByVal f As Form1, ByVal id As Integer, ByVal m As Object, ByVal d As Object, ByVal art As String) As String
-        Return f.saveLocation.Text & id & "_" & f.yearBox.Text & "_" & m & "_" & d & "_" & art & ".txt"
-    End Function
 
     <Theory>
     <InlineData(False)>
