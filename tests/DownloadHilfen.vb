@@ -42,6 +42,28 @@ Partial Public Class DownloadTests
         dienst.Dispose()
     End Sub
 
+    ' Abgelehnte Anmeldung (beide Teile): der Code prüft sie nicht; der Lauf wartet in "Wertetabelle stop"
+    ' auf eine Tabelle, die ohne Anmeldung nicht kommt, und speichert keine Anmeldeseite als Tabelle.
+    <Fact>
+    Public Sub Abgelehnte_Anmeldung_speichert_keine_Tabelle()
+        Dim ordner = NeuerDatenordner()
+        Dim dienst = PortaleStarten(ordner, "NIEMAND:NICHTS")
+        Dim f = Starten(ordner)
+        Try
+            f.CheckBox2.Checked = False
+            Zeigen(f.minuteRefreshButton)
+            f.minuteRefreshButton.PerformClick()
+            Assert.True(WartenBis(Function() f.Status.EndsWith(": Wertetabelle stop")), "Status: " & f.Status)
+            Warten(2000)
+            Assert.EndsWith(": Wertetabelle stop", f.Status)
+            Assert.Equal("Minutenwerte", f.WebStatus)
+            Assert.False(File.Exists(Datei(f, 1675, f.monthBox.Text, f.dayBox.Text, "min")))
+        Finally
+            f.Close()
+            PortaleBeenden(dienst)
+        End Try
+    End Sub
+
     ''' <summary>Wartet (mit laufender Nachrichtenschleife), bis bedingung gilt; höchstens sekunden.</summary>
     Friend Shared Function WartenBis(ByVal bedingung As Func(Of Boolean), Optional ByVal sekunden As Integer = 60) As Boolean
         Dim ende = Now.AddSeconds(sekunden)

@@ -453,7 +453,10 @@ Partial Public Class Form1
         minuteRefreshButton.PerformClick()
       Next
       Label29.Text = ""
-      ' Restores the day that was shown before the month run.
+      ' Restores the day that was shown before the month run, once the last day is fetched.
+      Do While Not WebStatus = "Idle"
+        Application.DoEvents()
+      Loop
       dayBox.Text = xsicher
     End If
   End Sub

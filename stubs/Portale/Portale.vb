@@ -307,7 +307,7 @@ Public Module Server
                     If tage.Count > 0 Then sb.Append(mo & "; " & j & "; " & tage.Sum(Function(x) x.Value).ToString("0.000", De) & vbLf)
                 Next
             Case "min"
-                sb.Append("Minutenwerte " & d & "." & m & "." & j & vbLf & "--------" & vbLf & "Stunde; Minute; Tag; Monat; Jahr; Leistung in W" & vbLf)
+                sb.Append("Minutenwerte " & d & "." & m & "." & j & vbLf & "--------" & vbLf & "Zeit; Tag; Monat; Jahr; Leistung in W" & vbLf)
                 Dim tag As New Date(j, m, d), kWh = 0.0
                 e.TryGetValue(tag, kWh)
                 Dim w = Minuten(kWh)

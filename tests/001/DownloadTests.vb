@@ -75,25 +75,28 @@ Partial Public Class DownloadTests
             f.dayBox.Text = Today.AddDays(-1).Day.ToString
             Zeigen(f.minuteRefreshButton)
             f.minuteRefreshButton.PerformClick()
-            Assert.True(WartenBis(Function() f.Status = "Minutenwerte: Abmelden gesamt erfolgreich."), "Status: " & f.Status)
+            Assert.True(WartenBis(Function() f.WebStatus = "Idle" AndAlso f.refreshButton.Enabled), "Status: " & f.Status)
             For Each id In {1596, 1675, 1665}
                 Dim zeilen = File.ReadAllLines(Datei(f, id, f.monthBox.Text, f.dayBox.Text, "min"))
                 Assert.True(zeilen.Length >= 1444, id & ": " & zeilen.Length)
             Next
             Assert.Equal("Minutenwerte: Abmelden gesamt erfolgreich.", f.statusBox.Text)
+            Dim punkte = f.minuteChart.Series("Home").Points
+            Assert.True(punkte.Count > 0 AndAlso punkte.Max(Function(p) p.YValues(0)) > 0)
         Finally
             f.Close()
             PortaleBeenden(dienst)
         End Try
     End Sub
 
-    <Fact(Skip:="Hängt nach dem letzten Tag (Ursache offen); siehe Bericht zu issue 6")>
+    <Fact>
     Public Sub Ganzen_Monat_aktualisieren_holt_jeden_Tag_bis_gestern()
         Dim ordner = NeuerDatenordner()
         Dim dienst = PortaleStarten(ordner)
         Dim f = Starten(ordner)
         Try
             f.CheckBox2.Checked = False
+            Dim vorher = f.dayBox.Text
             Dim letzter = If(Today.Month = CInt(f.monthBox.Text), Today.Day - 1, Date.DaysInMonth(CInt(f.yearBox.Text), CInt(f.monthBox.Text)))
             Zeigen(f.Button12)
             f.Button12.PerformClick()
@@ -103,6 +106,7 @@ Partial Public Class DownloadTests
                     Assert.True(File.Exists(Datei(f, id, f.monthBox.Text, tag, "min")), id & " Tag " & tag)
                 Next
             Next
+            Assert.Equal(vorher, f.dayBox.Text)
         Finally
             f.Close()
             PortaleBeenden(dienst)
@@ -134,6 +138,27 @@ Partial Public Class DownloadTests
             f.Close()
             PortaleBeenden(dienst)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Minuten_Aktualisieren_nach_dem_letzten_Tagesstand_meldet_sich()
+        Dim ordner = NeuerDatenordner()
+        Beispieldaten(ordner)
+        Using meldungen As New Meldungen
+            Dim f = Starten(ordner)
+            Try
+                f.CheckBox2.Checked = True
+                f.dayBox.Text = Today.Day.ToString
+                f.monthBox.Text = Today.Month.ToString
+                f.yearBox.Text = Today.Year.ToString
+                Zeigen(f.minuteRefreshButton)
+                f.minuteRefreshButton.PerformClick()
+                Assert.Equal({"Minutenwerte sind erst nach erfolgreicher Aktualisierung der Tageswerte für diesen Tag verfügbar"}, meldungen.Texte)
+                Assert.Equal("Idle", f.WebStatus)
+            Finally
+                f.Close()
+            End Try
+        End Using
     End Sub
 
 End Class

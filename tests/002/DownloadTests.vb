@@ -93,6 +93,7 @@ Partial Public Class DownloadTests
         Dim f = Starten(ordner)
         Try
             f.CheckBox2.Checked = False
+            Dim vorher = f.dayBox.Text
             Dim letzter = If(Today.Month = CInt(f.monthBox.Text), Today.Day - 1, Date.DaysInMonth(CInt(f.yearBox.Text), CInt(f.monthBox.Text)))
             Zeigen(f.Button12)
             f.Button12.PerformClick()
@@ -102,6 +103,7 @@ Partial Public Class DownloadTests
                     Assert.True(File.Exists(Datei(f, id, f.monthBox.Text, tag, "min")), id & " Tag " & tag)
                 Next
             Next
+            Assert.Equal(vorher, f.dayBox.Text)
         Finally
             f.Close()
             PortaleBeenden(dienst)
