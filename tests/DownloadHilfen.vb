@@ -4,7 +4,8 @@ Imports System.Reflection
 ''' <summary>
 ''' Die Web-Abrufe (issue 6) gegen die Stand-ins: die Browser-Engine stubs/Browser
 ''' (MONO_BROWSER_ENGINE=webkit) und den Portal-Server stubs/Portale, den jeder Test auf einem
-''' eigenen Port startet und über http_proxy anspricht; kein echter Host wird erreicht.
+''' eigenen Port startet und über http_proxy anspricht; kein echter Host wird erreicht. Hier die Hilfen
+''' und die Tests, die in beiden Teilen gleich laufen.
 ''' </summary>
 Partial Public Class DownloadTests
 
@@ -40,6 +41,81 @@ Partial Public Class DownloadTests
         Net.WebRequest.DefaultWebProxy = Net.WebRequest.GetSystemWebProxy()
         If Not dienst.HasExited Then dienst.Kill()
         dienst.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Minuten_Aktualisieren_holt_die_drei_Minutentabellen()
+        Dim ordner = NeuerDatenordner()
+        Dim dienst = PortaleStarten(ordner)
+        Dim f = Starten(ordner)
+        Try
+            f.CheckBox2.Checked = False
+            f.dayBox.Text = Today.AddDays(-1).Day.ToString
+            Zeigen(f.minuteRefreshButton)
+            f.minuteRefreshButton.PerformClick()
+            Assert.True(WartenBis(Function() f.WebStatus = "Idle" AndAlso f.refreshButton.Enabled), "Status: " & f.Status)
+            For Each id In {1596, 1675, 1665}
+                Dim zeilen = File.ReadAllLines(Datei(f, id, f.monthBox.Text, f.dayBox.Text, "min"))
+                Assert.True(zeilen.Length >= 1444, id & ": " & zeilen.Length)
+            Next
+            Assert.Equal("Minutenwerte: Abmelden gesamt erfolgreich.", f.statusBox.Text)
+            Dim punkte = f.minuteChart.Series("Home").Points
+            Assert.True(punkte.Count > 0 AndAlso punkte.Max(Function(p) p.YValues(0)) > 0)
+        Finally
+            f.Close()
+            PortaleBeenden(dienst)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Ganzen_Monat_aktualisieren_holt_jeden_Tag_bis_gestern()
+        Dim ordner = NeuerDatenordner()
+        Dim dienst = PortaleStarten(ordner)
+        Dim f = Starten(ordner)
+        Try
+            f.CheckBox2.Checked = False
+            Dim vorher = f.dayBox.Text
+            Dim letzter = If(Today.Month = CInt(f.monthBox.Text), Today.Day - 1, Date.DaysInMonth(CInt(f.yearBox.Text), CInt(f.monthBox.Text)))
+            Zeigen(f.Button12)
+            f.Button12.PerformClick()
+            Assert.True(WartenBis(Function() f.WebStatus = "Idle" AndAlso f.refreshButton.Enabled, 600), "Status: " & f.Status)
+            For tag = 1 To letzter
+                For Each id In {1596, 1675, 1665}
+                    Assert.True(File.Exists(Datei(f, id, f.monthBox.Text, tag, "min")), id & " Tag " & tag)
+                Next
+            Next
+            Assert.Equal(vorher, f.dayBox.Text)
+        Finally
+            f.Close()
+            PortaleBeenden(dienst)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Startseite_Enter_und_Abmelden()
+        Dim ordner = NeuerDatenordner()
+        Dim dienst = PortaleStarten(ordner)
+        Dim f = Starten(ordner)
+        Try
+            f.urlBox.Text = "photon-control.net/pages/index.aspx?lang=1"
+            f.Button1.PerformClick()
+            Assert.True(WartenBis(Function() f.Browser.Document IsNot Nothing AndAlso f.Browser.Document.Title = "Anmeldung"))
+            Assert.Equal("http://photon-control.net/pages/index.aspx?lang=1", f.urlBox.Text)
+            f.Browser.Document.All("userLogin_txtKdNr").SetAttribute("value", "KUNDENNUMMER_1")
+            f.Browser.Document.All("userLogin_txtZugangsCode").SetAttribute("value", "ZUGANGSCODE_1")
+            f.Browser.Document.All("userLogin_btnLogin").InvokeMember("click")
+            Assert.True(WartenBis(Function() f.Browser.Document IsNot Nothing AndAlso f.Browser.Document.Title = "Status"))
+            ' Enter in urlBox
+            f.urlBox.Text = "https://photon-control.net/pages/showStat.aspx?lang=1"
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.urlBox, {New KeyEventArgs(Keys.Enter)})
+            Assert.True(WartenBis(Function() f.Browser.Document IsNot Nothing AndAlso f.Browser.Document.Title = "Auswertung"))
+            f.logoutButton.PerformClick()
+            Assert.True(WartenBis(Function() f.Browser.Document IsNot Nothing AndAlso f.Browser.Document.All("userLogin_txtKdNr") IsNot Nothing))
+            Assert.StartsWith("https://photon-control.net/pages/index.aspx", f.urlBox.Text)
+        Finally
+            f.Close()
+            PortaleBeenden(dienst)
+        End Try
     End Sub
 
     ' Abgelehnte Anmeldung (beide Teile): der Code prüft sie nicht; der Lauf wartet in "Wertetabelle stop"
