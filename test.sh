@@ -16,7 +16,6 @@ passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/Tests*.dll; do
   log=$(mktemp)
   timeout 900 mono "$runner" "$dll" -parallel none -noshadow -noappdomain > "$log" 2>&1
-  pkill -f 'stubs/(Logger|Portale)/|pyftpdlib -i 127.0.0.1' || true
   out=$(cat "$log"); echo "$out" | grep -v "Gtk-WARNING\|fallback 'C' locale"
   line=$(echo "$out" | grep -E "Total: [0-9]+" | tail -n 1)
   if [ -z "$line" ]; then failed=$((failed + 1)); continue; fi

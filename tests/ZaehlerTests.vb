@@ -108,6 +108,7 @@ Public Class ZaehlerTests
         DienstBeenden(logger)
         Dim g As New Form1
         g.Show()
+        g.Timer4.Stop()
         Warten()
         Try
             Assert.Equal("01.12.2011", g.TextBox7.Text)
@@ -133,10 +134,14 @@ Public Class ZaehlerTests
             GetType(NotifyIcon).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.NotifyIcon1, {EventArgs.Empty})
             Warten()
             Assert.True(f.Visible)
+            ' Das Tray-Symbol wird beim Schließen abgebaut, nicht erst vom Finalizer nach der Nachrichtenschleife.
+            Dim abgebaut As Boolean = False
+            AddHandler f.NotifyIcon1.Disposed, Sub() abgebaut = True
             Dim beenden = f.ContextMenuStrip1.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Beenden")
             beenden.PerformClick()
             Warten()
             Assert.True(f.IsDisposed OrElse Not f.Visible)
+            Assert.True(abgebaut)
         Finally
             If Not f.IsDisposed Then f.Close()
         End Try

@@ -351,6 +351,8 @@ Partial Public Class Form1
         My.Settings.Save()
 
         UploadSonnenertrag()
+        ' Das Tray-Symbol wird abgebaut, solange die Nachrichtenschleife noch läuft.
+        NotifyIcon1.Dispose()
 
     End Sub
 

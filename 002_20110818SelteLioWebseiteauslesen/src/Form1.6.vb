@@ -370,6 +370,8 @@ Partial Public Class Form1
         ' Runs after the settings are saved. It changes monthBox and yearBox and reloads daily
         ' values.
         UploadSonnenertrag()
+        ' Das Tray-Symbol wird abgebaut, solange die Nachrichtenschleife noch läuft.
+        NotifyIcon1.Dispose()
 
     End Sub
 

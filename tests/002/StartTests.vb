@@ -18,6 +18,8 @@ Friend Module Programm
         End With
         Dim f As New Form1
         f.Show()
+        ' Timer4 liest von 21 bis 7 Uhr den Zählerstand als neuen Bezug ein: die Tests laufen zu jeder Uhrzeit gleich.
+        f.Timer4.Stop()
         Warten()
         Return f
     End Function
