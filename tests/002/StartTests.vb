@@ -1,30 +1,6 @@
 Imports _2011_08_18_SelteLio_Webseite_auslesen
 Imports Einstellungen = _2011_08_18_SelteLio_Webseite_auslesen.My.MySettings
 
-Friend Module Programm
-    ''' <summary>Startet Form1 wie MyApplication, mit ordner als Speicherort.</summary>
-    Public Function Starten(ByVal ordner As String, Optional ByVal einstellen As Action(Of Einstellungen) = Nothing) As Form1
-        With Einstellungen.Default
-            For Each e As Configuration.SettingsProperty In .Properties
-                .Item(e.Name) = ComponentModel.TypeDescriptor.GetConverter(e.PropertyType).ConvertFromInvariantString(e.DefaultValue)
-            Next
-            .Speicherort = ordner
-            .MinimiertStarten = False
-            .UploadHomeNachSonnenertrag = False
-            .LoggerHome = "127.0.0.1"
-            .LoggerPellarex = "127.0.0.1"
-            If einstellen IsNot Nothing Then einstellen(Einstellungen.Default)
-            .Save()
-        End With
-        Dim f As New Form1
-        f.Show()
-        ' Timer4 liest von 21 bis 7 Uhr den Zählerstand als neuen Bezug ein: die Tests laufen zu jeder Uhrzeit gleich.
-        f.Timer4.Stop()
-        Warten()
-        Return f
-    End Function
-End Module
-
 Public Class StartTests
 
     <Fact>
