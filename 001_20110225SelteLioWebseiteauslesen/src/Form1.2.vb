@@ -311,9 +311,9 @@ Partial Public Class Form1
         NotifyWerte(1) = monatsertrag_I1
         NotifyWerte(2) = monatsertrag_I2
 
-        NotifyWerte(3) = Ertragswerte_H(Today.Day - 1)
-        NotifyWerte(4) = Ertragswerte_I1(Today.Day - 1)
-        NotifyWerte(5) = Ertragswerte_I2(Today.Day - 1)
+        NotifyWerte(3) = Ertragswerte_H(Today.AddDays(-1).Day)
+        NotifyWerte(4) = Ertragswerte_I1(Today.AddDays(-1).Day)
+        NotifyWerte(5) = Ertragswerte_I2(Today.AddDays(-1).Day)
 
 
         dayChart.Series.Clear()
@@ -599,9 +599,10 @@ Partial Public Class Form1
     Private Sub Datenwerte_Monat_EinlesenAusFile()
 
         Dim s1 As String
-        ' With no year it returns without touching the arrays or DatenfileFehlt, so callers go on
-        ' with whatever the arrays held before.
+        ' With no year it returns without touching the arrays, and the month counts as a missing
+        ' file.
         If (yearBox.Text.ToString() = "") Then
+            DatenfileFehlt = True
             Exit Sub
         End If
 

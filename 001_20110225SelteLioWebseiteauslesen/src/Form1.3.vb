@@ -330,7 +330,7 @@ Partial Public Class Form1
 
         monthList.Items.AddRange(view)
 
-        For i = 1 To 15
+        For i = 0 To 15
             monthList.Items(i).UseItemStyleForSubItems = False
         Next
         ' The sum row goes back to item style so the gray background covers all its cells.
@@ -509,7 +509,7 @@ Partial Public Class Form1
 
 
         monthCompareList.Items.AddRange(view1)
-        For i = 1 To 12
+        For i = 0 To 12
             monthCompareList.Items(i).UseItemStyleForSubItems = False
         Next
         monthCompareList.Items(12).UseItemStyleForSubItems = True 'für grau Tag ausgrauen für Vgl
@@ -588,8 +588,8 @@ Partial Public Class Form1
     Private Sub Datenwerte_Jahr_EinlesenAusFile()
 
 
-        ' With an empty year box nothing is read, and the arrays keep their previous contents.
-        If yearBox.Text.ToString = "" Then Exit Sub
+        ' With an empty year box nothing is read, and the year counts as a missing file.
+        If yearBox.Text.ToString = "" Then DatenfileFehlt = True : Exit Sub
         Dim filenamezusatz As String
         filenamezusatz = "_" + yearBox.Text.ToString() + "_0_0_m.txt"
 

@@ -91,7 +91,7 @@ Partial Public Class Form1
         If Monatsbezeichnung.Length >= 5 Then
             Monatsbezeichnung = Monatsbezeichnung.Substring(0, 5)
         End If
-        NotifyStr = "kWh Ho-In-TV" & vbCrLf & Monatsbezeichnung & ": " & Format(Me.NotifyWerte(0), "####") & "-" & Format(Me.NotifyWerte(1), "####") & "-" & Format(Me.NotifyWerte(2), "####") & vbCrLf & Today.Day - 1 & ":     " & Format(Me.NotifyWerte(3), "###") & "-" & Format(Me.NotifyWerte(4), "###") & "-" & Format(Me.NotifyWerte(5), "###")
+        NotifyStr = "kWh Ho-In-TV" & vbCrLf & Monatsbezeichnung & ": " & Format(Me.NotifyWerte(0), "####") & "-" & Format(Me.NotifyWerte(1), "####") & "-" & Format(Me.NotifyWerte(2), "####") & vbCrLf & Today.AddDays(-1).Day & ":     " & Format(Me.NotifyWerte(3), "###") & "-" & Format(Me.NotifyWerte(4), "###") & "-" & Format(Me.NotifyWerte(5), "###")
         ' NotifyIcon.Text accepts at most 63 characters in this framework; longer text throws
         ' instead of being cut.
         If NotifyStr.Length < 64 Then
@@ -190,6 +190,7 @@ Partial Public Class Form1
 
         My.Settings.Reload()
         saveLocation.Text = My.Settings.Speicherort
+        saveLocation_Leave(saveLocation, EventArgs.Empty)
         TextBox6.Text = My.Settings.LogDatHome
         TextBox7.Text = My.Settings.LogDatPellarex
         TextBox8.Text = My.Settings.LogStandHome
@@ -206,11 +207,12 @@ Partial Public Class Form1
         ElseIf My.Settings.Standort = "unbekannt" Then
             RadioButton3.Checked = True
         End If
-        ' Close does not leave this method; the rest of Load still runs with the fallback folder.
+        ' Close runs FormClosing at once, which keeps the configured folder as Speicherort. Close
+        ' does not leave this method; the rest of Load still runs with the fallback folder.
         If Directory.Exists(saveLocation.Text) = False Then
             MessageBox.Show("Es existiert kein Verzeichnis " & saveLocation.Text & ", bitte anlegen.")
-            saveLocation.Text = "c:\temp\"
             Me.Close()
+            saveLocation.Text = "c:\temp\"
         End If
 
         Me.Text = "PV Anlagenvergleich Version 1.22"
@@ -285,14 +287,20 @@ Partial Public Class Form1
             IWE = True
             Return 0.0
         End If
-        ' Searches step by step from "Feed" so the first "value" after it is used.
-        s3 = Text.IndexOf("Feed") ' irgendwo vor der Energiewertezeile
-        s3 = Text.IndexOf("value", s3) ' Anfang des doppelten = vor Energiewert
-        s1 = Text.IndexOf("=", s3) ' Anfang des Energiewert
-        s2 = Text.IndexOf("read", s1) ' das Ende des Energiewertes
-        ' Takes the text between "=" plus one character and two characters before "read". Example:
-        ' ="1234" read gives 1234. Val gives 0 for text that is not a number.
-        Return Val(Text.Substring(s1 + 2, s2 - s1 - 4))
+        ' Searches step by step from "Feed" so the first "value" after it is used. A page without
+        ' these marks (an error or login page) gives no reading.
+        Try
+            s3 = Text.IndexOf("Feed") ' irgendwo vor der Energiewertezeile
+            s3 = Text.IndexOf("value", s3) ' Anfang des doppelten = vor Energiewert
+            s1 = Text.IndexOf("=", s3) ' Anfang des Energiewert
+            s2 = Text.IndexOf("read", s1) ' das Ende des Energiewertes
+            ' Takes the text between "=" plus one character and two characters before "read". Example:
+            ' ="1234" read gives 1234. Val gives 0 for text that is not a number.
+            Return Val(Text.Substring(s1 + 2, s2 - s1 - 4))
+        Catch ex As ArgumentOutOfRangeException
+            IWE = True
+            Return 0.0
+        End Try
     End Function
 
     Private Sub WebBrowser1_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Browser.NewWindow
@@ -342,7 +350,7 @@ Partial Public Class Form1
             My.Settings.LogStandPellarex = TextBox9.Text
         End If
 
-        My.Settings.AktIntervall = CInt(TextBox10.Text)
+        If IsNumeric(TextBox10.Text) Then My.Settings.AktIntervall = CInt(TextBox10.Text)
         My.Settings.MinAktNurBeiVollstDaten = CheckBox2.Checked
         My.Settings.UploadHomeNachSonnenertrag = CheckBox3.Checked
         My.Settings.MinimiertStarten = CheckBox4.Checked

@@ -30,9 +30,9 @@ Partial Public Class Form1
         Label20.Text = Ertrag_kw.ToString("###0.00") & "    (Aktualisiert: " & Now.ToString & ", Standort " & My.Settings.Standort & ")"
         ' Yield per installed kWp. For example, 56.35 kWh / 11.27 = 5.00.
         Label25.Text = (Ertrag_kw / 11.27).ToString("#0.00")
-        ' A new sample is stored on the first run (no previous value yet) or once the Minutes part
-        ' of the time gap is above zero, so the power below is averaged over at least a minute.
-        If Stichzaehler_I1_alt = 0 Or (Stichzeit_I1 - Stichzeit_I1_alt).Minutes > 0 Then
+        ' A new sample is stored on the first run (no previous value yet) or once at least a minute
+        ' has passed, so the power below is averaged over at least a minute.
+        If Stichzaehler_I1_alt = 0 Or (Stichzeit_I1 - Stichzeit_I1_alt).TotalMinutes >= 1 Then
           ' On the first sample there is no previous value, so only the reference point is stored.
           If Stichzaehler_I1_alt <> 0 Then
             ' The difference is in kWh over the elapsed seconds; ×1000 and ×3600/s turn it into
@@ -56,9 +56,9 @@ Partial Public Class Form1
       Else
         Label20.Text = Ertrag_kw.ToString("###0.00") & "    (Aktualisiert: " & Now.ToString & ", Standort " & My.Settings.Standort & ")"
         Label25.Text = (Ertrag_kw / 29.88).ToString("#0.00")
-        If Stichzaehler_I1_alt = 0 Or (Stichzeit_I1 - Stichzeit_I1_alt).Minutes > 0 Then
+        If Stichzaehler_I1_alt = 0 Or (Stichzeit_I1 - Stichzeit_I1_alt).TotalMinutes >= 1 Then
           If Stichzaehler_I1_alt <> 0 Then
-            Label23.Text = ((Ertrag_kw - Stichzaehler_I1_alt) * 1000 / (Stichzeit_I1 - Stichzeit_I1_alt).TotalSeconds * 3600).ToString("####")
+            Label23.Text = ((Ertrag_kw - Stichzaehler_I1_alt) * 1000 / (Stichzeit_I1 - Stichzeit_I1_alt).TotalSeconds * 3600).ToString("###0")
           End If
           Stichzaehler_I1_alt = Ertrag_kw
           Stichzeit_I1_alt = Stichzeit_I1
@@ -251,7 +251,9 @@ Partial Public Class Form1
               kw(i).m = Line(1)
               kw(i).j = Line(2)
               kw(i).a = Line(3)
-              kw(i).w = Val(Line(4))
+              ' A value with a dot was split into fields 4 and 5; they are joined again, and a
+              ' decimal comma becomes a dot, which Val reads.
+              kw(i).w = Val(String.Join(".", Line, 4, Line.Length - 4).Replace(",", "."))
               i = i + 1
             End If
           Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
@@ -406,7 +408,7 @@ Partial Public Class Form1
 
   Private Sub TextBox11_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dayBox.Leave
     Dim TageImMonat As Integer = Date.DaysInMonth(yearBox.Text, monthBox.Text)
-    Dim localvar As Integer = CInt(dayBox.Text)
+    Dim localvar As Integer = Val(dayBox.Text)
     If localvar < 1 Or Val(dayBox.Text) > TageImMonat Then
       dayBox.Text = "1"
     End If

@@ -132,7 +132,7 @@ Partial Public Class Form1
             If counterfield < 0 Then
                 minute = zeile
             Else
-                minute = Val(stuff(counterfield))
+                minute = If(stuff.Length > counterfield, Val(stuff(counterfield)), 0)
             End If
             If stuff.Length < valuefield + 1 OrElse stuff(valuefield) = "" OrElse minute <= 0 Then
                 Continue For

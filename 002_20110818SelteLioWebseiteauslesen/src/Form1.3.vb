@@ -15,6 +15,7 @@ Partial Public Class Form1
                 While Not sr.EndOfStream
                     a1.Add(sr.ReadLine().Replace("da[dx++]=""", "").Replace("""", ""))
                 End While
+                sr.Close()
                 a1.Reverse()
                 For Each str As String In a1
                     Dim dumy = str.Split({";"c, "."c, "|"c})

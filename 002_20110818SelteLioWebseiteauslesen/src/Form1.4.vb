@@ -237,12 +237,13 @@ Partial Public Class Form1
             NotifyWerte(0) = u
             NotifyWerte(1) = v
             NotifyWerte(2) = w
-            ' Uses Today.Day - 1 from the current date, not the month shown. With day n stored at
-            ' index n, this is the day before today; on the 1st it reads index 0. NotifyWerte
-            ' needs at least six entries.
-            NotifyWerte(3) = Ertragswerte_H(Today.Day - 1)
-            NotifyWerte(4) = Ertragswerte_I1(Today.Day - 1)
-            NotifyWerte(5) = Ertragswerte_I2(Today.Day - 1)
+            ' Uses yesterday's day from the current date, not the month shown. With day n stored
+            ' at index n, this is the day before today; on the 1st it is the last day of the
+            ' previous month, the month shown after the start. NotifyWerte needs at least six
+            ' entries.
+            NotifyWerte(3) = Ertragswerte_H(Today.AddDays(-1).Day)
+            NotifyWerte(4) = Ertragswerte_I1(Today.AddDays(-1).Day)
+            NotifyWerte(5) = Ertragswerte_I2(Today.AddDays(-1).Day)
 
             'Bar-Diagramm Tagesgrafik Monat
             'REM Liniendiagramm
@@ -522,9 +523,8 @@ Partial Public Class Form1
     Private Sub Datenwerte_Monat_EinlesenAusFile()
 
         Dim FileUhrzeitBisTxt As String
-        ' With an empty year nothing is read, DatenfileFehlt stays False and the arrays keep the
-        ' previous read.
-        If yearBox.Text.ToString = "" Then Exit Sub
+        ' With an empty year nothing is read, and the year counts as a missing file.
+        If yearBox.Text.ToString = "" Then DatenfileFehlt = True : Exit Sub
         ' Month and year go into the name as typed, so "8" and "08" name different files.
         ' saveLocation must end with a path separator because nothing is inserted between it and
         ' the id. Example: id 123, year 2011 and month 8 give 123_2011_8_0_t.txt after

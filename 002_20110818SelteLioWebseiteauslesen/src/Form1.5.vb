@@ -471,9 +471,8 @@ Partial Public Class Form1
     End Function
     Private Sub Datenwerte_Jahr_EinlesenAusFile()
         Dim Monatsdatenfilename As String
-        ' With an empty year box nothing is read, and the arrays and DatenfileFehlt keep their
-        ' previous state.
-        If yearBox.Text.ToString = "" Then Exit Sub
+        ' With an empty year box nothing is read, and the year counts as a missing file.
+        If yearBox.Text.ToString = "" Then DatenfileFehlt = True : Exit Sub
         ' The path is saveLocation, the plant id and this suffix joined directly, e.g. id 7 and
         ' year 2012 give "7_2012_0_0_m.txt". saveLocation must therefore end with a separator.
         Monatsdatenfilename = "_" & yearBox.Text.ToString & "_0_0_m.txt"      'in Jahresdaten steht das Jahr in der Mitte, 

@@ -109,7 +109,7 @@ Partial Public Class Form1
         End If
 
         Dim NotifyText As String
-        NotifyText = "kWh Ho-In-TV" & vbCrLf & Monatsname & ": " & Format(NotifyWerte(0), "####") & "-" & Format(NotifyWerte(1), "####") & "-" & Format(NotifyWerte(2), "####") & vbCrLf & (Today.Day - 1).ToString & ":     " & Format(NotifyWerte(3), "###") & "-" & Format(NotifyWerte(4), "###") & "-" & Format(NotifyWerte(5), "###")
+        NotifyText = "kWh Ho-In-TV" & vbCrLf & Monatsname & ": " & Format(NotifyWerte(0), "####") & "-" & Format(NotifyWerte(1), "####") & "-" & Format(NotifyWerte(2), "####") & vbCrLf & Today.AddDays(-1).Day.ToString & ":     " & Format(NotifyWerte(3), "###") & "-" & Format(NotifyWerte(4), "###") & "-" & Format(NotifyWerte(5), "###")
         ' NotifyIcon.Text throws ArgumentException for more than 63 characters, hence the
         ' exclusive limit of 64.
         If NotifyText.Length < 64 Then
@@ -199,6 +199,7 @@ Partial Public Class Form1
 
         My.Settings.Reload()
         saveLocation.Text = My.Settings.Speicherort
+        saveLocation_Leave(saveLocation, EventArgs.Empty)
         TextBox6.Text = My.Settings.LogDatHome
         TextBox7.Text = My.Settings.LogDatPellarex
         TextBox8.Text = My.Settings.LogStandHome
@@ -217,10 +218,12 @@ Partial Public Class Form1
             RadioButton3.Checked = True
         End If
 
+        ' Close runs FormClosing at once, which keeps the configured folder as Speicherort; the
+        ' rest of Load runs with the fallback folder.
         If System.IO.Directory.Exists(saveLocation.Text) = False Then
             MessageBox.Show("Es existiert kein Verzeichnis " & saveLocation.Text & ", bitte anlegen.")
-            saveLocation.Text = "c:\temp\"
             Me.Close()
+            saveLocation.Text = "c:\temp\"
         End If
         Me.Text = "PV Anlagenvergleich Version 1.22"
         WindowState = FormWindowState.Maximized
@@ -306,15 +309,21 @@ Partial Public Class Form1
             IWE = True
             Return 0.0
         End If
-        Middle = Istwertseite.IndexOf("Feed")
-        Middle = Istwertseite.IndexOf("value", Middle)
-        Start = Istwertseite.IndexOf("=", Middle)
-        Stop1 = Istwertseite.IndexOf("read", Start)
-        ' Expects the layout value="<number>" ... read. Start+2 skips the "=" and the opening
-        ' quote, and the length drops the closing quote and one separator before "read". For
-        ' value="123.4" read this gives 9-4 = 5 characters, "123.4". Val reads a leading number
-        ' with "." as decimal separator regardless of culture, and returns 0 if there is none.
-        Return Val(Istwertseite.Substring(Start + 2, Stop1 - Start - 4))
+        ' A page without these marks (an error or login page) gives no reading.
+        Try
+            Middle = Istwertseite.IndexOf("Feed")
+            Middle = Istwertseite.IndexOf("value", Middle)
+            Start = Istwertseite.IndexOf("=", Middle)
+            Stop1 = Istwertseite.IndexOf("read", Start)
+            ' Expects the layout value="<number>" ... read. Start+2 skips the "=" and the opening
+            ' quote, and the length drops the closing quote and one separator before "read". For
+            ' value="123.4" read this gives 9-4 = 5 characters, "123.4". Val reads a leading number
+            ' with "." as decimal separator regardless of culture, and returns 0 if there is none.
+            Return Val(Istwertseite.Substring(Start + 2, Stop1 - Start - 4))
+        Catch ex As ArgumentOutOfRangeException
+            IWE = True
+            Return 0.0
+        End Try
     End Function
 
     Private Sub WebBrowser1_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Browser.NewWindow
@@ -362,7 +371,7 @@ Partial Public Class Form1
             My.Settings.LogStandHome = TextBox8.Text
             My.Settings.LogStandPellarex = TextBox9.Text
         End If
-        My.Settings.AktIntervall = TextBox10.Text
+        If IsNumeric(TextBox10.Text) Then My.Settings.AktIntervall = TextBox10.Text
         My.Settings.MinAktNurBeiVollstDaten = CheckBox2.Checked
         My.Settings.UploadHomeNachSonnenertrag = CheckBox3.Checked
         My.Settings.MinimiertStarten = CheckBox4.Checked

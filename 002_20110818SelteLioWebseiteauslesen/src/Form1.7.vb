@@ -69,9 +69,8 @@ Partial Public Class Form1
                 ' chart.
                 Label25.Text = (ZeWert / 11.27).ToString("#0.00")
                 ' ZeObj = 0 means no earlier value yet, so the first reading only sets the
-                ' baseline for the rate. TimeSpan.Minutes is the minute component (0 to 59), not
-                ' the total.
-                If ZeObj = 0 Or (Zeit - ZeitObj).Minutes > 0 Then
+                ' baseline for the rate, which is renewed once at least a minute has passed.
+                If ZeObj = 0 Or (Zeit - ZeitObj).TotalMinutes >= 1 Then
                     ' Example: a rise of 0.5 over 120 seconds gives 0.5 * 1000 / 120 * 3600 =
                     ' 15000.
                     If Not ZeObj = 0 Then Label23.Text = ((ZeWert - ZeObj) * 1000 / (Zeit - ZeitObj).TotalSeconds * 3600).ToString("###0")
@@ -92,8 +91,8 @@ Partial Public Class Form1
             Else
                 Label20.Text = ZeWert.ToString("###0.00") & "    (Aktualisiert: " & Now.ToString & ", Standort " & My.Settings.Standort & ")"
                 Label25.Text = (ZeWert / 29.88).ToString("#0.00")
-                If ZeObj = 0 Or (Zeit - ZeitObj).Minutes > 0 Then
-                    If Not ZeObj = 0 Then Label23.Text = ((ZeWert - ZeObj) * 1000 / (Zeit - ZeitObj).TotalSeconds * 3600).ToString("####")
+                If ZeObj = 0 Or (Zeit - ZeitObj).TotalMinutes >= 1 Then
+                    If Not ZeObj = 0 Then Label23.Text = ((ZeWert - ZeObj) * 1000 / (Zeit - ZeitObj).TotalSeconds * 3600).ToString("###0")
                     ZeObj = ZeWert
                     ZeitObj = Zeit
                 End If
@@ -244,8 +243,8 @@ Partial Public Class Form1
             Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(PFadFile) ' Verbindung mit File zum Zählen der Einträge
                 MyReader.TextFieldType = FileIO.FieldType.Delimited
                 ' Dot and space both split fields, so a line with day.month.year, type and value
-                ' gives five fields. A value written with a decimal dot splits in two, and only
-                ' its integer part reaches currentRow(4).
+                ' gives five fields. A value written with a decimal dot splits in two; the second
+                ' pass joins the parts again.
                 MyReader.SetDelimiters(".", " ") ' Trennzeichen für die Funktion
                 kwAZ = 0
                 Dim currentRow() As String
@@ -275,7 +274,7 @@ Partial Public Class Form1
                             kw(AZ).m = currentRow(1)
                             kw(AZ).j = currentRow(2)
                             kw(AZ).a = currentRow(3)
-                            kw(AZ).w = Val(currentRow(4))
+                            kw(AZ).w = Val(String.Join(".", currentRow, 4, currentRow.Length - 4).Replace(",", "."))
                             AZ += 1
                         End If
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException

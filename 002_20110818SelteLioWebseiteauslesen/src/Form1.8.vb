@@ -546,8 +546,11 @@ Partial Public Class Form1
 
     ' Gets all content from a Stream and saves it as a String
     Private Function getStringFromURL(ByVal url As String) As String
-        ' Synchronous, so the form waits until the whole response is read.
-        Return getStreamFromURL(url).ReadToEnd()
+        ' Synchronous, so the form waits until the whole response is read. The reader closes the
+        ' response afterwards.
+        Using sr As StreamReader = getStreamFromURL(url)
+            Return sr.ReadToEnd()
+        End Using
     End Function
 
     ' Reads the file "filename" from the current workdirectory. It breaks
@@ -577,9 +580,8 @@ Partial Public Class Form1
             Dim lineWithoutWhitespace As String = line.Replace(" ", "")
 
             Dim stuff() As String = lineWithoutWhitespace.Split(New Char() {";"c})
-            ' This is read before the length check, so every line needs a counterfield column,
-            ' header lines included.
-            minute = Val(stuff(counterfield))
+            ' A line without a counterfield column (an empty line) gives 0 and is skipped below.
+            minute = If(stuff.Length > counterfield, Val(stuff(counterfield)), 0)
 
             ' If the line doesn't contain any intressting parts, don't consider it...
             If stuff.Length < valuefield + 1 Then

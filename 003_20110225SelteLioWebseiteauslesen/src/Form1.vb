@@ -29,6 +29,7 @@ Partial Public Class Form1
         My.Settings.Reload()
 
         saveLocation.Text = My.Settings.Speicherort
+        saveLocation_Leave(saveLocation, EventArgs.Empty)
         TB_L2PVLogNummer.Text = My.Settings.LogStandHome
         TB_L3PVLogNummer.Text = My.Settings.LogStandBezug
         CheckBox2.Checked = My.Settings.MinAktNurBeiVollstDaten
@@ -102,10 +103,10 @@ Partial Public Class Form1
 
         If System.IO.Directory.Exists(saveLocation.Text) = False Then
             MessageBox.Show("Es existiert kein Verzeichnis " & saveLocation.Text & ", bitte anlegen.")
-            ' The temp path is set before Close, so that is the location written back as
-            ' Speicherort when the form closes.
-            saveLocation.Text = "c:\temp\"
+            ' Close runs FormClosing at once, which keeps the configured folder as Speicherort;
+            ' the temp path is set afterwards.
             Close()
+            saveLocation.Text = "c:\temp\"
         End If
 
         Text = "FreeSol EV 2.38"
@@ -365,8 +366,8 @@ Partial Public Class Form1
             Using MyReader As New FileIO.TextFieldParser(saveLocationKW)
                 MyReader.TextFieldType = FileIO.FieldType.Delimited
                 ' Dot and space both split fields. For example, "15.3.2011 PV1 12,5" gives t=15,
-                ' m=3, j=2011, a=PV1 and w=12.5. A value written with a dot would be split into
-                ' two fields, and only its integer part would land in field 4.
+                ' m=3, j=2011, a=PV1 and w=12.5. A value written with a dot is split into two
+                ' fields, which are joined again below.
                 MyReader.SetDelimiters(".", " ")
 
 
@@ -404,9 +405,9 @@ Partial Public Class Form1
                             kw(i).m = currentRow(1)
                             kw(i).j = currentRow(2)
                             kw(i).a = currentRow(3)
-                            ' Field 4 uses a decimal comma in the file. It is converted here
-                            ' because Val only reads a dot.
-                            currentRow(4) = currentRow(4).Replace(",", ".")
+                            ' Field 4 uses a decimal comma in the file, or a dot that split it
+                            ' in two. It is converted here because Val only reads a dot.
+                            currentRow(4) = String.Join(".", currentRow, 4, currentRow.Length - 4).Replace(",", ".")
                             kw(i).w = Val(currentRow(4))
                             i = i + 1
                         End If

@@ -218,6 +218,8 @@ Public Class AnsichtenTests
                 Assert.Equal({w(0), Quoten(w)(0), w(2) / 84.04}, {p.XValue, p.YValues(0), f.monthChart.Series("Halle West").Points(i - 1).YValues(0)})
                 Dim farbe = If(i = a Or i = m, "Red", If(i = c, "", "LimeGreen"))
                 Assert.Equal(Enumerable.Repeat(farbe, 6), {f.monthList, f.monthCompareList}.SelectMany(Function(l) Enumerable.Range(1, 3).Select(Function(k) l.Items(monat - 1).SubItems(k).ForeColor.Name.Replace("WindowText", ""))))
+                ' Die Zellfarben werden nur ohne den Stil der Zeile gezeichnet, auch im Januar.
+                Assert.Equal({False, False}, {f.monthList.Items(monat - 1).UseItemStyleForSubItems, f.monthCompareList.Items(monat - 1).UseItemStyleForSubItems})
             Next
             Dim s = Enumerable.Range(0, 3).Select(Function(k) Enumerable.Range(1, 12).Sum(Function(i) wert(k, i))).ToArray
             Dim ns = s.Select(Function(x, k) x / KWp(k)).ToArray
@@ -305,9 +307,11 @@ Public Class AnsichtenTests
             Assert.Equal(Date.DaysInMonth(j, m) & "." & m & "." & j & "|Datenfile fehlt", Titel(f.minuteChart))
             Klicken(f.Button11)
             pruefen(1)
-            f.dayBox.Text = "40"
-            Ausloesen(f.dayBox, "OnLeave", EventArgs.Empty)
-            Assert.Equal("1", f.dayBox.Text)
+            For Each eingabe In {"40", ""}
+                f.dayBox.Text = eingabe
+                Ausloesen(f.dayBox, "OnLeave", EventArgs.Empty)
+                Assert.Equal("1", f.dayBox.Text)
+            Next
             f.dayBox.Text = "2"
             Ausloesen(f.dayBox, "OnLeave", EventArgs.Empty)
             Assert.Equal("2", f.dayBox.Text)
@@ -381,6 +385,11 @@ Public Class AnsichtenTests
             Warten(50)
             Assert.Equal(tag, Titel(f.minuteChart))
             Assert.Equal(901, Y(f.minuteChart, "Home").Count(Function(x) x = 0))
+            ' Ein leeres Jahr zählt als fehlende Tabelle.
+            f.yearBox.Text = ""
+            f.CheckBox2.Checked = True
+            Warten(50)
+            Assert.All({f.dayChart, f.dayCompareChart, f.monthChart, f.monthCompareChart}, Sub(c) Assert.Equal(Gestern.Month & "/|Datenfile fehlt", Titel(c)))
         Finally
             f.Close()
         End Try

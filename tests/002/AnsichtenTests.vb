@@ -348,6 +348,12 @@ Public Class AnsichtenTests
             Assert.Equal(1, f.minuteChart.Titles.Count)
             Assert.Equal(3, f.minuteChart.Series.Count)
             Assert.All(f.minuteChart.Series("Home").Points, Sub(p) Assert.Equal(0, p.YValues(0)))
+            ' Ein leeres Jahr zählt als fehlende Tabelle, statt aus dem Jahr zu rechnen.
+            f.yearBox.Text = ""
+            f.CheckBox2.Checked = True
+            For Each c In {f.dayChart, f.dayCompareChart, f.monthChart, f.monthCompareChart}
+                Assert.Equal("Datenfile fehlt", c.Titles(1).Text)
+            Next
         Finally
             f.CheckBox2.Checked = True
             f.Close()

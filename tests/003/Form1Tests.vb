@@ -104,7 +104,7 @@ Public Class Form1Tests
         Assert.StartsWith("Es existiert kein Verzeichnis " & ordner, meldungen.Single())
         Assert.True(f.IsDisposed)
         Einst.Default.Reload()
-        Assert.Equal("c:\temp\", Einst.Default.Speicherort)
+        Assert.Equal(Path.Combine(ordner, "fehlt") & "\", Einst.Default.Speicherort)
     End Sub
 
     <Fact>
