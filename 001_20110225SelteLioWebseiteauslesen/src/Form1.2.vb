@@ -156,16 +156,16 @@ Partial Public Class Form1
                 hz = k.ToString()
             End If
 
-            'Ertrag pro kWp/d Rhelp --> Formeln: Ertragswerte_H(k) / 11.27
-            Dim Rhelp As Double
-            Dim Ihelp As Double
-            Dim TVhelp As Double
+            'Ertrag pro kWp/d --> Formeln: Ertragswerte_H(k) / 11.27
+            Dim Ertrag_pro_kWp_H As Double
+            Dim Ertrag_pro_kWp_I1 As Double
+            Dim Ertrag_pro_kWp_I2 As Double
 
             ' The same per-plant divisors appear in the sums, the chart and Tagesvergleich. They
             ' have to change together or the columns stop matching.
-            Rhelp = Ertragswerte_H(k) / 11.27
-            Ihelp = Ertragswerte_I1(k) / 29.88
-            TVhelp = Ertragswerte_I2(k) / 84.04
+            Ertrag_pro_kWp_H = Ertragswerte_H(k) / 11.27
+            Ertrag_pro_kWp_I1 = Ertragswerte_I1(k) / 29.88
+            Ertrag_pro_kWp_I2 = Ertragswerte_I2(k) / 84.04
 
             ' Monatssummen bilden
             monatsertrag_H = monatsertrag_H + Ertragswerte_H(k)
@@ -178,9 +178,9 @@ Partial Public Class Form1
             If (Ertragswerte_I2(k) > 0.05) Then vz_I2 = vz_I2 + 1
 
             'normierten Wert berechnen und in Prozent umrechnen
-            wert_H = (Rhelp / (erwart_h * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(CInt(yearBox.Text), CInt(monthBox.Text)))) * 100
-            wert_I1 = (Ihelp / (erwart_i1 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(CInt(yearBox.Text), CInt(monthBox.Text)))) * 100
-            wert_I2 = (TVhelp / (erwart_i2 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(CInt(yearBox.Text), CInt(monthBox.Text)))) * 100
+            wert_H = (Ertrag_pro_kWp_H / (erwart_h * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(CInt(yearBox.Text), CInt(monthBox.Text)))) * 100
+            wert_I1 = (Ertrag_pro_kWp_I1 / (erwart_i1 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(CInt(yearBox.Text), CInt(monthBox.Text)))) * 100
+            wert_I2 = (Ertrag_pro_kWp_I2 / (erwart_i2 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(CInt(yearBox.Text), CInt(monthBox.Text)))) * 100
 
 
             Dim zeiledummiW As String() = New String(9) {}
@@ -191,9 +191,9 @@ Partial Public Class Form1
             zeiledummiW(3) = Format(Ertragswerte_I2(k), "####")             'TV in Wh
 
 
-            zeiledummiW(4) = Stri_wag(Rhelp)                              'nHo in Wh/kWp
-            zeiledummiW(5) = Stri_wag(Ihelp)                              'nIn in Wh/kWp
-            zeiledummiW(6) = Stri_wag(TVhelp)                              'nTV in Wh/kWp
+            zeiledummiW(4) = Stri_wag(Ertrag_pro_kWp_H)                     'nHo in Wh/kWp
+            zeiledummiW(5) = Stri_wag(Ertrag_pro_kWp_I1)                    'nIn in Wh/kWp
+            zeiledummiW(6) = Stri_wag(Ertrag_pro_kWp_I2)                    'nTV in Wh/kWp
 
             ' A custom "###" format prints zero as an empty cell.
             zeiledummiW(7) = wert_H.ToString("###")                         '% Ho

@@ -264,11 +264,11 @@ Partial Public Class Form1
             yearBox.Text = (Val(yearBox.Text) + 1).ToString()
             Datenwerte_Jahr_EinlesenAusFile()
 
-            Dim vollstሣndig_H, vollstሣndig_I1, vollstሣndig_I2 As Boolean
+            Dim vollständig_H, vollständig_I1, vollständig_I2 As Boolean
 
-            vollstሣndig_H = True
-            vollstሣndig_I1 = True
-            vollstሣndig_I2 = True
+            vollständig_H = True
+            vollständig_I1 = True
+            vollständig_I2 = True
 
             'wenn keinnen 0,00 kWh Tag im ganzen Jahr auftrat.
 
@@ -287,9 +287,9 @@ Partial Public Class Form1
 
                 ' Any month below 0.05 kWh in the rolling window leaves that plant's value as
                 ' "unbek." instead of a partial sum.
-                If ErtragswerteM_H(i) < 0.05 Then vollstሣndig_H = False
-                If ErtragswerteM_I1(i) < 0.05 Then vollstሣndig_I1 = False
-                If ErtragswerteM_I2(i) < 0.05 Then vollstሣndig_I2 = False
+                If ErtragswerteM_H(i) < 0.05 Then vollständig_H = False
+                If ErtragswerteM_I1(i) < 0.05 Then vollständig_I1 = False
+                If ErtragswerteM_I2(i) < 0.05 Then vollständig_I2 = False
             Next
 
 
@@ -299,14 +299,14 @@ Partial Public Class Form1
                 ertrJahr_I1_sum += VorjahrErtragswerteM_I1(i)
                 ertrJahr_I2_sum += VorjahrErtragswerteM_I2(i)
 
-                If VorjahrErtragswerteM_H(i) < 0.05 Then vollstሣndig_H = False
-                If VorjahrErtragswerteM_I1(i) < 0.05 Then vollstሣndig_I1 = False
-                If VorjahrErtragswerteM_I2(i) < 0.05 Then vollstሣndig_I2 = False
+                If VorjahrErtragswerteM_H(i) < 0.05 Then vollständig_H = False
+                If VorjahrErtragswerteM_I1(i) < 0.05 Then vollständig_I1 = False
+                If VorjahrErtragswerteM_I2(i) < 0.05 Then vollständig_I2 = False
 
             Next
-            If vollstሣndig_H Then vorjahr_H = (ertrJahr_H_sum / 11.27).ToString("####0")
-            If vollstሣndig_I1 Then vorjahr_I1 = (ertrJahr_I1_sum / 29.88).ToString("####0")
-            If vollstሣndig_I2 Then vorjahr_I2 = (ertrJahr_I2_sum / 84.04).ToString("####0")
+            If vollständig_H Then vorjahr_H = (ertrJahr_H_sum / 11.27).ToString("####0")
+            If vollständig_I1 Then vorjahr_I1 = (ertrJahr_I1_sum / 29.88).ToString("####0")
+            If vollständig_I2 Then vorjahr_I2 = (ertrJahr_I2_sum / 84.04).ToString("####0")
 
 
         End If

@@ -28,7 +28,7 @@ Partial Public Class Form1
     'Tagesgrafik
 
     Private Sub Tagesgrafik()
-        Dim haelfte_H, haelfte_I1, haelfte_I2 As Double
+        Dim Ertrag_pro_kWp_H, Ertrag_pro_kWp_I1, Ertrag_pro_kWp_I2 As Double
         Dim tag As Integer 'Schlüsselwert für viewed file,
         Dim PV_text As String
         Dim u, v, w, x, y, z, a, b, c As Double
@@ -112,9 +112,9 @@ Partial Public Class Form1
                 ' Turns the day's yield into a specific yield, using the divisor the chart axis
                 ' title gives as kWp: 56.35 kWh / 11.27 = 5.0. The same divisors appear again in
                 ' the sums and in the chart and must stay in step.
-                haelfte_H = Ertragswerte_H(tag + 1) / 11.27
-                haelfte_I1 = Ertragswerte_I1(tag + 1) / 29.88
-                haelfte_I2 = Ertragswerte_I2(tag + 1) / 84.04
+                Ertrag_pro_kWp_H = Ertragswerte_H(tag + 1) / 11.27
+                Ertrag_pro_kWp_I1 = Ertragswerte_I1(tag + 1) / 29.88
+                Ertrag_pro_kWp_I2 = Ertragswerte_I2(tag + 1) / 84.04
                 u = u + Ertragswerte_H(tag + 1)
                 v = v + Ertragswerte_I1(tag + 1)
                 w = w + Ertragswerte_I2(tag + 1)
@@ -123,9 +123,9 @@ Partial Public Class Form1
                 If Ertragswerte_I2(tag + 1) > 0.05 Then c = c + 1
 
                 'TESTPHASE
-                x = haelfte_H / (erwart_h * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(yearBox.Text, monthBox.Text)) * 100
-                y = haelfte_I1 / (erwart_i1 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(yearBox.Text, monthBox.Text)) * 100
-                z = haelfte_I2 / (erwart_i2 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(yearBox.Text, monthBox.Text)) * 100
+                x = Ertrag_pro_kWp_H / (erwart_h * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(yearBox.Text, monthBox.Text)) * 100
+                y = Ertrag_pro_kWp_I1 / (erwart_i1 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(yearBox.Text, monthBox.Text)) * 100
+                z = Ertrag_pro_kWp_I2 / (erwart_i2 * verteil(CInt(monthBox.Text) - 1) / 100 / DateTime.DaysInMonth(yearBox.Text, monthBox.Text)) * 100
                 'TESTPHASE ENDE
 
                 PV_text = CStr(tag + 1)
@@ -139,9 +139,9 @@ Partial Public Class Form1
                 ' blank cell.
                 Datenwerte(2) = Format(Ertragswerte_I1(tag + 1), "####")
                 Datenwerte(3) = Format(Ertragswerte_I2(tag + 1), "####")
-                Datenwerte(4) = Stri_wag(haelfte_H)
-                Datenwerte(5) = Stri_wag(haelfte_I1)
-                Datenwerte(6) = Stri_wag(haelfte_I2)
+                Datenwerte(4) = Stri_wag(Ertrag_pro_kWp_H)
+                Datenwerte(5) = Stri_wag(Ertrag_pro_kWp_I1)
+                Datenwerte(6) = Stri_wag(Ertrag_pro_kWp_I2)
 
                 Datenwerte(7) = x.ToString("###")
                 Datenwerte(8) = y.ToString("###")
@@ -153,12 +153,12 @@ Partial Public Class Form1
                 ' Add the newly created subitem to the ListView.
                 item(tag) = subitem
             Next tag
-            haelfte_H = u / 11.27
-            haelfte_I1 = v / 29.88
-            haelfte_I2 = w / 84.04
-            x = haelfte_H / (erwart_h * verteil(CInt(monthBox.Text) - 1) / 100) * 100
-            y = haelfte_I1 / (erwart_i1 * verteil(CInt(monthBox.Text) - 1) / 100) * 100
-            z = haelfte_I2 / (erwart_i2 * verteil(CInt(monthBox.Text) - 1) / 100) * 100
+            Ertrag_pro_kWp_H = u / 11.27
+            Ertrag_pro_kWp_I1 = v / 29.88
+            Ertrag_pro_kWp_I2 = w / 84.04
+            x = Ertrag_pro_kWp_H / (erwart_h * verteil(CInt(monthBox.Text) - 1) / 100) * 100
+            y = Ertrag_pro_kWp_I1 / (erwart_i1 * verteil(CInt(monthBox.Text) - 1) / 100) * 100
+            z = Ertrag_pro_kWp_I2 / (erwart_i2 * verteil(CInt(monthBox.Text) - 1) / 100) * 100
 
             ' Create a string array to hold the data for each row. 
             Datenwerte = New String(9) {}
@@ -166,9 +166,9 @@ Partial Public Class Form1
             Datenwerte(1) = Format(u, "####")
             Datenwerte(2) = Format(v, "####")
             Datenwerte(3) = Format(w, "####")
-            Datenwerte(4) = Stri_wag(haelfte_H)
-            Datenwerte(5) = Stri_wag(haelfte_I1)
-            Datenwerte(6) = Stri_wag(haelfte_I2)
+            Datenwerte(4) = Stri_wag(Ertrag_pro_kWp_H)
+            Datenwerte(5) = Stri_wag(Ertrag_pro_kWp_I1)
+            Datenwerte(6) = Stri_wag(Ertrag_pro_kWp_I2)
             Datenwerte(7) = x.ToString("###")
             Datenwerte(8) = y.ToString("###")
             Datenwerte(9) = z.ToString("###")
@@ -306,7 +306,7 @@ Partial Public Class Form1
 
     Private Sub Tagesvergleich()
         Dim verh_H_I1(0 To 35), verh_H_I2(0 To 35) As Double
-        Dim haẽlfte_H(0 To 35), haẽlfte_I1(0 To 35), haẽlfte_I2(0 To 35) As Double
+        Dim Ertrag_pro_kWp_Y_H(0 To 35), Ertrag_pro_kWp_Y_I1(0 To 35), Ertrag_pro_kWp_Y_I2(0 To 35) As Double
         Dim tag As Integer 'Schlüsselwert für viewed file,
         Dim PV_text As String
         Dim u, v, w As Double
@@ -378,26 +378,26 @@ Partial Public Class Form1
             v = 0
             w = 0
             For tag = 0 To 31
-                haẽlfte_H(tag + 1) = Ertragswerte_H(tag + 1) / 11.27
-                haẽlfte_I1(tag + 1) = Ertragswerte_I1(tag + 1) / 29.88
-                haẽlfte_I2(tag + 1) = Ertragswerte_I2(tag + 1) / 84.04
+                Ertrag_pro_kWp_Y_H(tag + 1) = Ertragswerte_H(tag + 1) / 11.27
+                Ertrag_pro_kWp_Y_I1(tag + 1) = Ertragswerte_I1(tag + 1) / 29.88
+                Ertrag_pro_kWp_Y_I2(tag + 1) = Ertragswerte_I2(tag + 1) / 84.04
                 u = u + Ertragswerte_H(tag + 1)
                 v = v + Ertragswerte_I1(tag + 1)
                 w = w + Ertragswerte_I2(tag + 1)
                 ' A zero denominator stores Nothing, which for a Double is 0. With the fixed axis
                 ' range of 0.7 to 1.3, such days fall outside the visible area of the comparison
                 ' chart.
-                If haẽlfte_I1(tag + 1) = 0 Then
+                If Ertrag_pro_kWp_Y_I1(tag + 1) = 0 Then
                     verh_H_I1(tag + 1) = Nothing
                 Else
                     ' Ratio of specific yields. Example: Home 50 kWh gives 4.44, Pellarex 120 kWh
                     ' gives 4.02, so the ratio is 1.10.
-                    verh_H_I1(tag + 1) = haẽlfte_H(tag + 1) / haẽlfte_I1(tag + 1)
+                    verh_H_I1(tag + 1) = Ertrag_pro_kWp_Y_H(tag + 1) / Ertrag_pro_kWp_Y_I1(tag + 1)
                 End If
-                If haẽlfte_I2(tag + 1) = 0 Then
+                If Ertrag_pro_kWp_Y_I2(tag + 1) = 0 Then
                     verh_H_I2(tag + 1) = Nothing
                 Else
-                    verh_H_I2(tag + 1) = haẽlfte_H(tag + 1) / haẽlfte_I2(tag + 1)
+                    verh_H_I2(tag + 1) = Ertrag_pro_kWp_Y_H(tag + 1) / Ertrag_pro_kWp_Y_I2(tag + 1)
                 End If
 
                 PV_text = CStr(tag + 1)
@@ -409,9 +409,9 @@ Partial Public Class Form1
                 Datenwerte(1) = Format(Ertragswerte_H(tag + 1), "####")
                 Datenwerte(2) = Format(Ertragswerte_I1(tag + 1), "####")
                 Datenwerte(3) = Format(Ertragswerte_I2(tag + 1), "####")
-                Datenwerte(4) = Stri_wag(haẽlfte_H(tag + 1))
-                Datenwerte(5) = Stri_wag(haẽlfte_I1(tag + 1))
-                Datenwerte(6) = Stri_wag(haẽlfte_I2(tag + 1))
+                Datenwerte(4) = Stri_wag(Ertrag_pro_kWp_Y_H(tag + 1))
+                Datenwerte(5) = Stri_wag(Ertrag_pro_kWp_Y_I1(tag + 1))
+                Datenwerte(6) = Stri_wag(Ertrag_pro_kWp_Y_I2(tag + 1))
                 Datenwerte(7) = Stri_wag(verh_H_I1(tag + 1))
                 Datenwerte(8) = Stri_wag(verh_H_I2(tag + 1))
 
@@ -422,18 +422,18 @@ Partial Public Class Form1
                 item(tag) = subitem
             Next tag
             ' Index 0 holds the monthly sums, while days use indices 1 to 32.
-            haẽlfte_H(0) = u / 11.27
-            haẽlfte_I1(0) = v / 29.88
-            haẽlfte_I2(0) = w / 84.04
-            If haẽlfte_I1(0) = 0 Then
+            Ertrag_pro_kWp_Y_H(0) = u / 11.27
+            Ertrag_pro_kWp_Y_I1(0) = v / 29.88
+            Ertrag_pro_kWp_Y_I2(0) = w / 84.04
+            If Ertrag_pro_kWp_Y_I1(0) = 0 Then
                 verh_Summe_H_I1 = Nothing
             Else
-                verh_Summe_H_I1 = haẽlfte_H(0) / haẽlfte_I1(0)
+                verh_Summe_H_I1 = Ertrag_pro_kWp_Y_H(0) / Ertrag_pro_kWp_Y_I1(0)
             End If
-            If haẽlfte_I2(0) = 0 Then
+            If Ertrag_pro_kWp_Y_I2(0) = 0 Then
                 verh_Summe_H_I2 = Nothing
             Else
-                verh_Summe_H_I2 = haẽlfte_H(0) / haẽlfte_I2(0)
+                verh_Summe_H_I2 = Ertrag_pro_kWp_Y_H(0) / Ertrag_pro_kWp_Y_I2(0)
             End If
 
             ' Create a string array to hold the data for each row. 
@@ -442,9 +442,9 @@ Partial Public Class Form1
             Datenwerte(1) = Format(u, "####")
             Datenwerte(2) = Format(v, "####")
             Datenwerte(3) = Format(w, "####")
-            Datenwerte(4) = Stri_wag(haẽlfte_H(0))
-            Datenwerte(5) = Stri_wag(haẽlfte_I1(0))
-            Datenwerte(6) = Stri_wag(haẽlfte_I2(0))
+            Datenwerte(4) = Stri_wag(Ertrag_pro_kWp_Y_H(0))
+            Datenwerte(5) = Stri_wag(Ertrag_pro_kWp_Y_I1(0))
+            Datenwerte(6) = Stri_wag(Ertrag_pro_kWp_Y_I2(0))
             Datenwerte(7) = Stri_wag(verh_Summe_H_I1)
             Datenwerte(8) = Stri_wag(verh_Summe_H_I2)
 
