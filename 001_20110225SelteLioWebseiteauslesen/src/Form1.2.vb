@@ -598,7 +598,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Datenwerte_Monat_EinlesenAusFile()
 
-        Dim s1 As String
+        Dim filenamezusatz As String
         ' With no year it returns without touching the arrays, and the month counts as a missing
         ' file.
         If (yearBox.Text.ToString() = "") Then
@@ -608,11 +608,11 @@ Partial Public Class Form1
 
         ' Example: id 5, year 2011 and month 3 give "5_2011_3_0_t.txt". The month is used as
         ' typed, without padding.
-        s1 = "_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_0_t.txt"
+        filenamezusatz = "_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_0_t.txt"
         Try
-            Ertragswerte_H = readFileToArray(id_H & s1, 32, 0, 3)
-            Ertragswerte_I1 = readFileToArray(id_I1 & s1, 32, 0, 3)
-            Ertragswerte_I2 = readFileToArray(id_I2 & s1, 32, 0, 3)
+            Ertragswerte_H = readFileToArray(id_H & filenamezusatz, 32, 0, 3)
+            Ertragswerte_I1 = readFileToArray(id_I1 & filenamezusatz, 32, 0, 3)
+            Ertragswerte_I2 = readFileToArray(id_I2 & filenamezusatz, 32, 0, 3)
             ' Day entries of Korrekturwerte.txt replace the days just read, as the gray cells claim.
             Datenkorrektur()
         Catch ex As IO.FileNotFoundException

@@ -53,7 +53,7 @@ Partial Public Class Form1
         Dim ertrMonth_I1_last_sum As Double 'Ertraege an 0,00 liefernde Tage im Vormonth
         Dim ertrMonth_I2_last_sum As Double 'Ertraege an 0,00 liefernde Tage im Vormonth
 
-        Dim ImMonatNullEETage As String
+        Dim Monatstext As String
 
         Dim ii As Integer
 
@@ -105,9 +105,9 @@ Partial Public Class Form1
 
             ' Two leading spaces keep one-digit months aligned with two-digit ones.
             If ii < 10 Then
-                ImMonatNullEETage = "  " + ii.ToString
+                Monatstext = "  " + ii.ToString
             Else
-                ImMonatNullEETage = ii.ToString
+                Monatstext = ii.ToString
             End If
             ' Months under 0.05 kWh count as not delivered, and their planned share is collected
             ' for the year projection below.
@@ -130,7 +130,7 @@ Partial Public Class Form1
             Formatiert_value_I2 = Format(ErtragswerteM_I2(ii), "####")
 
 
-            strings(0) = ImMonatNullEETage
+            strings(0) = Monatstext
             strings(1) = Formatiert_value_H
             strings(2) = Formatiert_value_I1
             strings(3) = Formatiert_value_I2
@@ -404,7 +404,7 @@ Partial Public Class Form1
         Dim j As Integer
         Dim lvi, lvi_last As ListViewItem
 
-        Dim ImMonatNullEETage As String
+        Dim Monatstext As String
 
         Dim vergleich1_last, vergleich2_last As Double
 
@@ -435,9 +435,9 @@ Partial Public Class Form1
             ii = i + 1
 
             If ii < 10 Then
-                ImMonatNullEETage = "  " + ii.ToString
+                Monatstext = "  " + ii.ToString
             Else
-                ImMonatNullEETage = ii.ToString
+                Monatstext = ii.ToString
             End If
             vergleich1(ii) = ErtragswerteM_H(ii) / 11.27
             vergleich2(ii) = ErtragswerteM_I1(ii) / 29.88
@@ -460,7 +460,7 @@ Partial Public Class Form1
                 HalleWest_grad(ii) = 0
             End If
 
-            strings1(0) = ImMonatNullEETage
+            strings1(0) = Monatstext
             strings1(1) = Format(ErtragswerteM_H(ii), "####")
             strings1(2) = Format(ErtragswerteM_I1(ii), "####")
             strings1(3) = Format(ErtragswerteM_I2(ii), "####")

@@ -256,21 +256,21 @@ Partial Public Class Form1
         Me.TopMost = False
     End Sub
     Private Function Istwert(ByRef IWE As Boolean) As Double
-        Dim Text As String
+        Dim Istwertseite As String
         Dim ErgebnisGefunden As Boolean
-        Dim Browser As New WebClient
+        Dim wclient As New WebClient
         Dim s1, s2, s3 As Integer
 
         ' IWE reports that no reading was possible; the 0.0 returned then is not a measured value.
         IWE = False
-        Browser.Credentials = New NetworkCredential("root", "root")
+        wclient.Credentials = New NetworkCredential("root", "root")
         If RadioButton1.Checked Then ' Home
             Try
                 ErgebnisGefunden = My.Computer.Network.Ping(My.Settings.LoggerHome)
             Catch ex As Exception
             End Try
             If ErgebnisGefunden Then
-                Text = Browser.DownloadString("http://" & My.Settings.LoggerHome & "/cgi-bin/menu.cgi?mode=data")
+                Istwertseite = wclient.DownloadString("http://" & My.Settings.LoggerHome & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
                 Return 0.0
@@ -278,7 +278,7 @@ Partial Public Class Form1
         ElseIf RadioButton2.Checked Then ' Pellarex
             ErgebnisGefunden = My.Computer.Network.Ping(My.Settings.LoggerPellarex)
             If ErgebnisGefunden Then
-                Text = Browser.DownloadString("http://" & My.Settings.LoggerPellarex & "/cgi-bin/menu.cgi?mode=data")
+                Istwertseite = wclient.DownloadString("http://" & My.Settings.LoggerPellarex & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
                 Return 0.0
@@ -290,13 +290,13 @@ Partial Public Class Form1
         ' Searches step by step from "Feed" so the first "value" after it is used. A page without
         ' these marks (an error or login page) gives no reading.
         Try
-            s3 = Text.IndexOf("Feed") ' irgendwo vor der Energiewertezeile
-            s3 = Text.IndexOf("value", s3) ' Anfang des doppelten = vor Energiewert
-            s1 = Text.IndexOf("=", s3) ' Anfang des Energiewert
-            s2 = Text.IndexOf("read", s1) ' das Ende des Energiewertes
+            s3 = Istwertseite.IndexOf("Feed") ' irgendwo vor der Energiewertezeile
+            s3 = Istwertseite.IndexOf("value", s3) ' Anfang des doppelten = vor Energiewert
+            s1 = Istwertseite.IndexOf("=", s3) ' Anfang des Energiewert
+            s2 = Istwertseite.IndexOf("read", s1) ' das Ende des Energiewertes
             ' Takes the text between "=" plus one character and two characters before "read". Example:
             ' ="1234" read gives 1234. Val gives 0 for text that is not a number.
-            Return Val(Text.Substring(s1 + 2, s2 - s1 - 4))
+            Return Val(Istwertseite.Substring(s1 + 2, s2 - s1 - 4))
         Catch ex As ArgumentOutOfRangeException
             IWE = True
             Return 0.0

@@ -103,32 +103,32 @@ Partial Public Class Form1
   End Function
   Private Sub Timer4_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer4.Tick
     Static first4 As Boolean = True
-    Dim Stand_h_1700 As Double
+    Dim Nachtstand As Double
     If first4 Then
       Timer4.Interval = 600000 ' es reichen ein paar Minuten
     End If
     ' Takes the reading only from 21:00 to 06:59. Timer4 repeats every 10 minutes, so the last
     ' night reading overwrites the earlier ones.
     If (Now.Hour > 20 Or Now.Hour < 7) And RadioButton1.Checked Then
-      Stand_h_1700 = Istwert(IstWertError)
+      Nachtstand = Istwert(IstWertError)
       If Not IstWertError Then
         ' After 21:00 the reading is dated for the following day; before 07:00 it is dated today.
         If Now.Hour > 20 Then
           TextBox6.Text = Today.AddDays(1).Date.ToString
         Else : TextBox6.Text = Today.Date.ToString
         End If
-        TextBox8.Text = Stand_h_1700.ToString
+        TextBox8.Text = Nachtstand.ToString
       End If
     End If
 
     If (Now.Hour > 20 Or Now.Hour < 7) And RadioButton2.Checked Then
-      Stand_h_1700 = Istwert(IstWertError)
+      Nachtstand = Istwert(IstWertError)
       If Not IstWertError Then
         If Now.Hour > 20 Then ' also abends möchte ich für den Folgetag ablesen
           TextBox7.Text = Today.AddDays(1).Date.ToString
         Else : TextBox7.Text = Today.Date.ToString
         End If
-        TextBox9.Text = Stand_h_1700.ToString
+        TextBox9.Text = Nachtstand.ToString
       End If
     End If
   End Sub
@@ -386,7 +386,7 @@ Partial Public Class Form1
 
   Private Sub Minutenwerte_EinlesenAusFile()
     'Funktion liest Minutenwerte aus dem file 
-    Dim file716 As String   ' hier werden die Minutenwerte in ein file gespeichert, das wird dann für den Sourcefile  verwendet
+    Dim filenamezusatz As String   ' hier werden die Minutenwerte in ein file gespeichert, das wird dann für den Sourcefile  verwendet
     Dim i As Integer
 
     'alle Minutenwerte erstmal auf Null setzen
@@ -395,11 +395,11 @@ Partial Public Class Form1
       Minutenwerte_I2(i) = 0
       Minutenwerte_H(i) = 0
     Next
-    file716 = "_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt"  ' Minutenwerte
+    filenamezusatz = "_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt"  ' Minutenwerte
     Try
-      Minutenwerte_H = readFileToArray(id_H & file716, 1500, -1, 5)
-      Minutenwerte_I1 = readFileToArray(id_I1 & file716, 1500, -1, 5)
-      Minutenwerte_I2 = readFileToArray(id_I2 & file716, 1500, -1, 5)
+      Minutenwerte_H = readFileToArray(id_H & filenamezusatz, 1500, -1, 5)
+      Minutenwerte_I1 = readFileToArray(id_I1 & filenamezusatz, 1500, -1, 5)
+      Minutenwerte_I2 = readFileToArray(id_I2 & filenamezusatz, 1500, -1, 5)
       Datenkorrektur() 'Datei Korrekturwerte.txt wird zum Bereinigen der Daten verwendet
     Catch ex As IO.FileNotFoundException
       DatenfileFehlt = True

@@ -522,20 +522,20 @@ Partial Public Class Form1
     '----------------------------------------------------
     Private Sub Datenwerte_Monat_EinlesenAusFile()
 
-        Dim FileUhrzeitBisTxt As String
+        Dim filenamezusatz As String
         ' With an empty year nothing is read, and the year counts as a missing file.
         If yearBox.Text.ToString = "" Then DatenfileFehlt = True : Exit Sub
         ' Month and year go into the name as typed, so "8" and "08" name different files.
         ' saveLocation must end with a path separator because nothing is inserted between it and
         ' the id. Example: id 123, year 2011 and month 8 give 123_2011_8_0_t.txt after
         ' saveLocation.
-        FileUhrzeitBisTxt = "_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_0_t.txt"
+        filenamezusatz = "_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_0_t.txt"
 
         Try
             'id_H id_I1 id_I2 
-            Ertragswerte_H = readFileToArray(saveLocation.Text & id_H & FileUhrzeitBisTxt, 32, 0, 3)
-            Ertragswerte_I1 = readFileToArray(saveLocation.Text & id_I1 & FileUhrzeitBisTxt, 32, 0, 3)
-            Ertragswerte_I2 = readFileToArray(saveLocation.Text & id_I2 & FileUhrzeitBisTxt, 32, 0, 3)
+            Ertragswerte_H = readFileToArray(saveLocation.Text & id_H & filenamezusatz, 32, 0, 3)
+            Ertragswerte_I1 = readFileToArray(saveLocation.Text & id_I1 & filenamezusatz, 32, 0, 3)
+            Ertragswerte_I2 = readFileToArray(saveLocation.Text & id_I2 & filenamezusatz, 32, 0, 3)
             ' Runs only after all three files were read; a missing file skips it.
             Datenkorrektur()
         Catch e As System.IO.FileNotFoundException

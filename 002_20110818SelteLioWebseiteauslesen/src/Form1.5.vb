@@ -22,11 +22,11 @@ Partial Public Class Form1
     Private Sub Monatsgrafik()
         Dim monatswertH, monatswertI1, monatswertI2 As Double       'die gerechneten monatlichen spezifischen Erträge
         Dim monat As Integer
-        Dim monatneu As String
+        Dim Monatstext As String
         Dim wagerechneteSymbole(15) As ListViewItem
         Dim monatszeile As ListViewItem
         Dim SummeKumuliertH, SummeKumuliertI1, SummeKumuliertI2 As Double
-        Dim usw_empfehlung_h, usw_empfehlung_i1, usw_empfehlung_i2 As Double
+        Dim ertrJahr_Month_H, ertrJahr_Month_I1, ertrJahr_Month_I2 As Double
         Dim Summe_Verteilung_LeerwerteH, Summe_Verteilung_LeerwerteI1, Summe_Verteilung_LeerwerteI2 As Double
         Dim Szeilenwerte_Kopie() As String
         Dim jahrszeile As ListViewItem, jahrwertw As ListViewItem
@@ -55,9 +55,9 @@ Partial Public Class Form1
         SummeKumuliertH = 0
         SummeKumuliertI1 = 0
         SummeKumuliertI2 = 0
-        usw_empfehlung_h = 0
-        usw_empfehlung_i1 = 0
-        usw_empfehlung_i2 = 0
+        ertrJahr_Month_H = 0
+        ertrJahr_Month_I1 = 0
+        ertrJahr_Month_I2 = 0
         Summe_Verteilung_LeerwerteH = 0
         Summe_Verteilung_LeerwerteI1 = 0
         Summe_Verteilung_LeerwerteI2 = 0
@@ -76,9 +76,9 @@ Partial Public Class Form1
             SummeKumuliertI2 = SummeKumuliertI2 + ErtragswerteM_I2(iM)      'kumulierte Summe des Momats
             ' Two leading spaces keep one-digit months aligned with 10–12.
             If iM < 10 Then
-                monatneu = "  " & iM.ToString
+                Monatstext = "  " & iM.ToString
             Else
-                monatneu = iM.ToString
+                Monatstext = iM.ToString
             End If
             ' This uses the same 0.05 empty threshold as Stri_wag and the rolling check. The
             ' shares of these months are later added to the forecast as if they were met.
@@ -95,19 +95,19 @@ Partial Public Class Form1
             ' Share of the month's expected yield in percent, with verteil read as a percentage of
             ' the yearly expectation. Example: erwart_h 1000, verteil 10 and monatswertH 90 give
             ' 90 / 100 * 100 = 90.
-            usw_empfehlung_h = monatswertH / (erwart_h * verteil(monat) / 100) * 100
-            usw_empfehlung_i1 = monatswertI1 / (erwart_i1 * verteil(monat) / 100) * 100
-            usw_empfehlung_i2 = monatswertI2 / (erwart_i2 * verteil(monat) / 100) * 100
-            Szeilenwerte_Kopie = New String() {monatneu, _
+            ertrJahr_Month_H = monatswertH / (erwart_h * verteil(monat) / 100) * 100
+            ertrJahr_Month_I1 = monatswertI1 / (erwart_i1 * verteil(monat) / 100) * 100
+            ertrJahr_Month_I2 = monatswertI2 / (erwart_i2 * verteil(monat) / 100) * 100
+            Szeilenwerte_Kopie = New String() {Monatstext, _
                                       Format(ErtragswerteM_H(iM), "####"), _
                                       Format(ErtragswerteM_I1(iM), "####"), _
                                       Format(ErtragswerteM_I2(iM), "####"), _
                                       Stri_wag(monatswertH), _
                                       Stri_wag(monatswertI1), _
                                       Stri_wag(monatswertI2), _
-                                      usw_empfehlung_h.ToString("###"), _
-                                      usw_empfehlung_i1.ToString("###"), _
-                                      usw_empfehlung_i2.ToString("###")}
+                                      ertrJahr_Month_H.ToString("###"), _
+                                      ertrJahr_Month_I1.ToString("###"), _
+                                      ertrJahr_Month_I2.ToString("###")}
             monatszeile = New ListViewItem(Szeilenwerte_Kopie)
             wagerechneteSymbole(monat) = monatszeile
         Next
@@ -115,9 +115,9 @@ Partial Public Class Form1
         monatswertI1 = SummeKumuliertI1 / 29.88
         monatswertI2 = SummeKumuliertI2 / 84.04
         ' Yearly share in percent, e.g. 800 against erwart_h 1000 gives 80.
-        usw_empfehlung_h = monatswertH / erwart_h * 100
-        usw_empfehlung_i1 = monatswertI1 / erwart_i1 * 100
-        usw_empfehlung_i2 = monatswertI2 / erwart_i2 * 100
+        ertrJahr_Month_H = monatswertH / erwart_h * 100
+        ertrJahr_Month_I1 = monatswertI1 / erwart_i1 * 100
+        ertrJahr_Month_I2 = monatswertI2 / erwart_i2 * 100
         'also bisherige Summe + eigener Erwartungswert "Hochrechnung"
 
         Szeilenwerte_Kopie = New String() {"Summe", _
@@ -127,38 +127,38 @@ Partial Public Class Form1
                                       Stri_wag(monatswertH), _
                                       Stri_wag(monatswertI1), _
                                       Stri_wag(monatswertI2), _
-                                      usw_empfehlung_h.ToString("###"), _
-                                      usw_empfehlung_i1.ToString("###"), _
-                                      usw_empfehlung_i2.ToString("###")}
+                                      ertrJahr_Month_H.ToString("###"), _
+                                      ertrJahr_Month_I1.ToString("###"), _
+                                      ertrJahr_Month_I2.ToString("###")}
         monatszeile = New ListViewItem(Szeilenwerte_Kopie)
         wagerechneteSymbole(12) = monatszeile
 
         'hochrechnung
-        usw_empfehlung_h = monatswertH / erwart_h * 100 + Summe_Verteilung_LeerwerteH + verteil(CInt(monthBox.Text) - 1) * (DateTime.DaysInMonth(Aktualisierungsstand_H.Year, Aktualisierungsstand_H.Month) - Aktualisierungsstand_H.Day) / DateTime.DaysInMonth(Aktualisierungsstand_H.Year, Aktualisierungsstand_H.Month)
-        usw_empfehlung_i1 = monatswertI1 / erwart_i1 * 100 + Summe_Verteilung_LeerwerteI1 + verteil(CInt(monthBox.Text) - 1) * (DateTime.DaysInMonth(Aktualisierungsstand_I1.Year, Aktualisierungsstand_I1.Month) - Aktualisierungsstand_I1.Day) / DateTime.DaysInMonth(Aktualisierungsstand_I1.Year, Aktualisierungsstand_I1.Month)
-        usw_empfehlung_i2 = monatswertI2 / erwart_i2 * 100 + Summe_Verteilung_LeerwerteI2 + verteil(CInt(monthBox.Text) - 1) * (DateTime.DaysInMonth(Aktualisierungsstand_I2.Year, Aktualisierungsstand_I2.Month) - Aktualisierungsstand_I2.Day) / DateTime.DaysInMonth(Aktualisierungsstand_I2.Year, Aktualisierungsstand_I2.Month)
+        ertrJahr_Month_H = monatswertH / erwart_h * 100 + Summe_Verteilung_LeerwerteH + verteil(CInt(monthBox.Text) - 1) * (DateTime.DaysInMonth(Aktualisierungsstand_H.Year, Aktualisierungsstand_H.Month) - Aktualisierungsstand_H.Day) / DateTime.DaysInMonth(Aktualisierungsstand_H.Year, Aktualisierungsstand_H.Month)
+        ertrJahr_Month_I1 = monatswertI1 / erwart_i1 * 100 + Summe_Verteilung_LeerwerteI1 + verteil(CInt(monthBox.Text) - 1) * (DateTime.DaysInMonth(Aktualisierungsstand_I1.Year, Aktualisierungsstand_I1.Month) - Aktualisierungsstand_I1.Day) / DateTime.DaysInMonth(Aktualisierungsstand_I1.Year, Aktualisierungsstand_I1.Month)
+        ertrJahr_Month_I2 = monatswertI2 / erwart_i2 * 100 + Summe_Verteilung_LeerwerteI2 + verteil(CInt(monthBox.Text) - 1) * (DateTime.DaysInMonth(Aktualisierungsstand_I2.Year, Aktualisierungsstand_I2.Month) - Aktualisierungsstand_I2.Day) / DateTime.DaysInMonth(Aktualisierungsstand_I2.Year, Aktualisierungsstand_I2.Month)
 
         Szeilenwerte_Kopie = New String() {"Jahr", _
                                     "%", _
                                     "", "", "", "", "", _
-                                    usw_empfehlung_h.ToString("###"), _
-                                    usw_empfehlung_i1.ToString("###"), _
-                                    usw_empfehlung_i2.ToString("###")}
+                                    ertrJahr_Month_H.ToString("###"), _
+                                    ertrJahr_Month_I1.ToString("###"), _
+                                    ertrJahr_Month_I2.ToString("###")}
         jahrszeile = New ListViewItem(Szeilenwerte_Kopie)
         wagerechneteSymbole(13) = jahrszeile        'Die Jahresabweichung in % wird angegeben
 
         ' Turns the forecast percentage back into the unit of erwart_*, e.g. 95 % of 1000 gives
         ' 950.
-        usw_empfehlung_h = usw_empfehlung_h * erwart_h / 100
-        usw_empfehlung_i1 = usw_empfehlung_i1 * erwart_i1 / 100
-        usw_empfehlung_i2 = usw_empfehlung_i2 * erwart_i2 / 100
+        ertrJahr_Month_H = ertrJahr_Month_H * erwart_h / 100
+        ertrJahr_Month_I1 = ertrJahr_Month_I1 * erwart_i1 / 100
+        ertrJahr_Month_I2 = ertrJahr_Month_I2 * erwart_i2 / 100
         Szeilenwerte_Kopie = New String() {"Jahr", _
                                     "kWh", _
                                     yearBox.Text, _
                                     "", "", "", "", _
-                                    usw_empfehlung_h.ToString("###"), _
-                                    usw_empfehlung_i1.ToString("###"), _
-                                    usw_empfehlung_i2.ToString("###")}
+                                    ertrJahr_Month_H.ToString("###"), _
+                                    ertrJahr_Month_I1.ToString("###"), _
+                                    ertrJahr_Month_I2.ToString("###")}
         jahrwertw = New ListViewItem(Szeilenwerte_Kopie)
         wagerechneteSymbole(14) = jahrwertw     'die Jahresabweichung in kWh wird angegeben
         'Die Jahresabweichung in kWh zum Vorjahr wird angegeben - hier muß neu nach dem vorjahr Datenwert gesucht werden
@@ -305,12 +305,12 @@ Partial Public Class Form1
     End Sub
     Private Sub Monatsvergleich()
         Dim monatswertH(35), monatswertI1(35), monatswertI2(35) As Double 'die Speicherung der monatlichen spezifischen Erträge
-        Dim TabellenMonatswertH(35), TabellenMonatswertI1(35) As Double 'die Speicherung der monatlichen spezifischen Erträge
+        Dim verh_H_I1(35), verh_H_I2(35) As Double 'die Speicherung der monatlichen Ertragsverhältnisse
         Dim monat As Integer
-        Dim u_title As String
+        Dim Monatstext As String
         Dim wagerechneteSymbole(12) As ListViewItem
         Dim monatszeile As ListViewItem
-        Dim SummeKumuliertH, SummeKumuliertI1, SummeKumuliertI2, SummeKumuliertHI1, SummeKumuliertHI2 As Double
+        Dim SummeKumuliertH, SummeKumuliertI1, SummeKumuliertI2, verh_Summe_H_I1, verh_Summe_H_I2 As Double
         Dim Szeilenwerte_Kopie() As String
         Dim spalte As Integer
         Dim kw_tabellen_index As Integer
@@ -334,9 +334,9 @@ Partial Public Class Form1
 
         For monat = 0 To 11
             If monat + 1 < 10 Then
-                u_title = "  " & (monat + 1).ToString
+                Monatstext = "  " & (monat + 1).ToString
             Else
-                u_title = (monat + 1).ToString
+                Monatstext = (monat + 1).ToString
             End If
             monatswertH(monat + 1) = ErtragswerteM_H(monat + 1) / 11.27        ' Für Werte in der Liste nach kWh/kWp umrechnen und Zellformatierung anpassen
             monatswertI1(monat + 1) = ErtragswerteM_I1(monat + 1) / 29.88       'Intego
@@ -347,27 +347,27 @@ Partial Public Class Form1
 
             ' Buggyfix-Anlage als Referenzanladen eintragen-Falls I1 kW Null ist, Anlage eintragen-sonst geht der Wert null verloren
             If monatswertI1(monat + 1) <> 0 Then
-                ' TabellenMonatswertH holds Home/Intego and TabellenMonatswertI1 holds Home/TV
+                ' verh_H_I1 holds Home/Intego and verh_H_I2 holds Home/TV
                 ' Vital. A zero divisor gives 0, which Stri_wag shows as blank, instead of
                 ' Infinity or NaN. Example: 4.0 against 3.2 gives 1.25.
-                TabellenMonatswertH(monat + 1) = monatswertH(monat + 1) / monatswertI1(monat + 1)
-            Else : TabellenMonatswertH(monat + 1) = 0
+                verh_H_I1(monat + 1) = monatswertH(monat + 1) / monatswertI1(monat + 1)
+            Else : verh_H_I1(monat + 1) = 0
             End If
             'Buggyfix-Anlage als Referenzanladen eintragen-Falls I2 kW Null ist, Anlage eintragen-sonst geht der Wert null verloren
             If monatswertI2(monat + 1) <> 0 Then
-                TabellenMonatswertI1(monat + 1) = monatswertH(monat + 1) / monatswertI2(monat + 1)
-            Else : TabellenMonatswertI1(monat + 1) = 0
+                verh_H_I2(monat + 1) = monatswertH(monat + 1) / monatswertI2(monat + 1)
+            Else : verh_H_I2(monat + 1) = 0
             End If
 
-            Szeilenwerte_Kopie = New String() {u_title, _
+            Szeilenwerte_Kopie = New String() {Monatstext, _
                                       Format(ErtragswerteM_H(monat + 1), "####"), _
                                       Format(ErtragswerteM_I1(monat + 1), "####"), _
                                       Format(ErtragswerteM_I2(monat + 1), "####"), _
                                       Stri_wag(monatswertH(monat + 1)), _
                                       Stri_wag(monatswertI1(monat + 1)), _
                                       Stri_wag(monatswertI2(monat + 1)), _
-                                      Stri_wag(TabellenMonatswertH(monat + 1)), _
-                                      Stri_wag(TabellenMonatswertI1(monat + 1))}
+                                      Stri_wag(verh_H_I1(monat + 1)), _
+                                      Stri_wag(verh_H_I2(monat + 1))}
             monatszeile = New ListViewItem(Szeilenwerte_Kopie)
             wagerechneteSymbole(monat) = monatszeile
         Next 'für monat = 1 To 12
@@ -378,14 +378,14 @@ Partial Public Class Form1
         monatswertI2(0) = SummeKumuliertI2 / 84.04
         'Summenverhältnis Home/Intego eintragen
         If monatswertI1(0) <> 0 Then
-            SummeKumuliertHI1 = monatswertH(0) / monatswertI1(0)     'Der Wert müßte im Prinzip dasselbe sein wie den Spaltenwert der erste Spalte, weil beide auf Januar bis zum heutigen Monat phase kumuliert sind
-        Else : SummeKumuliertHI1 = 0
+            verh_Summe_H_I1 = monatswertH(0) / monatswertI1(0)     'Der Wert müßte im Prinzip dasselbe sein wie den Spaltenwert der erste Spalte, weil beide auf Januar bis zum heutigen Monat phase kumuliert sind
+        Else : verh_Summe_H_I1 = 0
         End If
 
         'Summenverhältnis Home/TV Vital eintragen
         If monatswertI2(0) <> 0 Then
-            SummeKumuliertHI2 = monatswertH(0) / monatswertI2(0)     'Der Wert müßte im Prinzip dasselbe sein wie den Spaltenwert der erste Spalte, weil beide auf Januar bis zum heutigen Monat phase kumuliert sind
-        Else : SummeKumuliertHI2 = 0
+            verh_Summe_H_I2 = monatswertH(0) / monatswertI2(0)     'Der Wert müßte im Prinzip dasselbe sein wie den Spaltenwert der erste Spalte, weil beide auf Januar bis zum heutigen Monat phase kumuliert sind
+        Else : verh_Summe_H_I2 = 0
         End If
 
         Szeilenwerte_Kopie = New String() {"Summe", _
@@ -395,8 +395,8 @@ Partial Public Class Form1
                                       Stri_wag(monatswertH(0)), _
                                       Stri_wag(monatswertI1(0)), _
                                       Stri_wag(monatswertI2(0)), _
-                                      Stri_wag(SummeKumuliertHI1), _
-                                      Stri_wag(SummeKumuliertHI2)}
+                                      Stri_wag(verh_Summe_H_I1), _
+                                      Stri_wag(verh_Summe_H_I2)}
         monatszeile = New ListViewItem(Szeilenwerte_Kopie)
         wagerechneteSymbole(12) = monatszeile
 
@@ -448,8 +448,8 @@ Partial Public Class Form1
         monthCompareChart.Series("Home/TV Vital").ChartType = DataVisualization.Charting.SeriesChartType.Point
         For monat = 1 To 12
             'Für die ersten Serie jetzt die Einträge machen
-            monthCompareChart.Series("Home/Intego").Points.AddXY(ErtragswerteM_H(monat), TabellenMonatswertH(monat)) ' Da keine Liniendiagramm, aber dennoch "bluelines" werden alle Werte grundsätzlich in beide Richtungen angegeben
-            monthCompareChart.Series("Home/TV Vital").Points.AddXY(ErtragswerteM_H(monat), TabellenMonatswertI1(monat))
+            monthCompareChart.Series("Home/Intego").Points.AddXY(ErtragswerteM_H(monat), verh_H_I1(monat)) ' Da keine Liniendiagramm, aber dennoch "bluelines" werden alle Werte grundsätzlich in beide Richtungen angegeben
+            monthCompareChart.Series("Home/TV Vital").Points.AddXY(ErtragswerteM_H(monat), verh_H_I2(monat))
         Next
         monthCompareChart.Titles.Clear()
         monthCompareChart.Titles.Add(yearBox.Text)

@@ -273,7 +273,7 @@ Partial Public Class Form1
 
     Private Function Istwert(ByRef IWE As Boolean) As Double
         Dim Istwertseite As String
-        Dim Content As Boolean
+        Dim ErgebnisGefunden As Boolean
         Dim Start, Middle, Stop1 As Integer
         Dim wclient As New System.Net.WebClient
         ' IWE is True whenever no reading was taken. The return value is then 0.0, which must not
@@ -282,12 +282,12 @@ Partial Public Class Form1
         wclient.Credentials = New NetworkCredential("root", "root")
         If RadioButton1.Checked Then
             Try
-                Content = My.Computer.Network.Ping(My.Settings.LoggerHome)
+                ErgebnisGefunden = My.Computer.Network.Ping(My.Settings.LoggerHome)
             Catch ex As System.Exception
             End Try
 
 
-            If Content = True Then
+            If ErgebnisGefunden = True Then
                 Istwertseite = wclient.DownloadString("http://" & My.Settings.LoggerHome & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
@@ -295,10 +295,10 @@ Partial Public Class Form1
             End If
 
         ElseIf RadioButton2.Checked Then
-            Content = My.Computer.Network.Ping(My.Settings.LoggerPellarex)
+            ErgebnisGefunden = My.Computer.Network.Ping(My.Settings.LoggerPellarex)
 
 
-            If Content = True Then
+            If ErgebnisGefunden = True Then
                 Istwertseite = wclient.DownloadString("http://" & My.Settings.LoggerPellarex & "/cgi-bin/menu.cgi?mode=data")
             Else
                 IWE = True
@@ -385,7 +385,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub UploadSonnenertrag()
-        Dim month As String = ""
+        Dim javascript As String = ""
         If CheckBox3.Checked Then
             monthBox.Text = Aktualisierungsstand_H.Month.ToString()
             yearBox.Text = Aktualisierungsstand_H.Year.ToString()
@@ -395,31 +395,31 @@ Partial Public Class Form1
             ' CInt rounds before scaling, ties to even: 412.6 gives 413000 and 412.5 gives 412000.
             ' The daily values and the earlier monthly values are scaled without rounding.
             monatswert_int = CInt(ms1) * 1000
-            month = "mo[mx++]=""" & Aktualisierungsstand_H.Day & "." & Aktualisierungsstand_H.Month.ToString("00") & "." & Aktualisierungsstand_H.Year & "|"
-            month += monatswert_int.ToString()
-            month += """" & vbCrLf
+            javascript = "mo[mx++]=""" & Aktualisierungsstand_H.Day & "." & Aktualisierungsstand_H.Month.ToString("00") & "." & Aktualisierungsstand_H.Year & "|"
+            javascript += monatswert_int.ToString()
+            javascript += """" & vbCrLf
 
             For i = 1 To 5
                 ' Earlier months are dated with their last day from DaysInMonth, so February gets
                 ' 28 or 29. The day of the first entry is not zero-padded, while the daily entries
                 ' are.
-                month += "mo[mx++]=""" & System.DateTime.DaysInMonth((Today.AddDays(-1).AddMonths(-i).Year), (Today.AddDays(-1).AddMonths(-i).Month)) & "." & Today.AddDays(-1).AddMonths(-i).Month.ToString("00") & "." & Today.AddDays(-1).AddMonths(-i).Year & "|"
+                javascript += "mo[mx++]=""" & System.DateTime.DaysInMonth((Today.AddDays(-1).AddMonths(-i).Year), (Today.AddDays(-1).AddMonths(-i).Month)) & "." & Today.AddDays(-1).AddMonths(-i).Month.ToString("00") & "." & Today.AddDays(-1).AddMonths(-i).Year & "|"
                 ' yearBox holds the year of the latest Home value here. Months falling in another
                 ' year are read from VorjahrErtragswerteM_H; with yesterday in February, i = 2
                 ' gives December of the year before.
                 If Today.AddDays(-1).AddMonths(-i).Year = Val(yearBox.Text) Then
-                    month += (ErtragswerteM_H((Today.AddDays(-1).AddMonths(-i).Month)) * 1000).ToString()
+                    javascript += (ErtragswerteM_H((Today.AddDays(-1).AddMonths(-i).Month)) * 1000).ToString()
                 Else
-                    month += (VorjahrErtragswerteM_H((Today.AddDays(-1).AddMonths(-i).Month)) * 1000).ToString()
+                    javascript += (VorjahrErtragswerteM_H((Today.AddDays(-1).AddMonths(-i).Month)) * 1000).ToString()
                 End If
-                month += """" & vbCrLf
+                javascript += """" & vbCrLf
             Next
             ' Overwrites the file. The path joins saveLocation.Text directly, which relies on the
             ' trailing backslash added in saveLocation_Leave.
             Dim out1 As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "months.js", False, Encoding.ASCII)
-            out1.Write(month)
+            out1.Write(javascript)
             out1.Close()
-            month = ""
+            javascript = ""
             ' Copies the reference month's days before Tagesgrafik loads the previous month.
             ' The day table holds the days 1 to 31.
             Dim tempertrag_h(35) As Double
@@ -435,16 +435,16 @@ Partial Public Class Form1
             monthBox.Text = ((Aktualisierungsstand_H.Month)).ToString
             For j = 0 To 26
 
-                month += "da[dx++]=""" & ((Aktualisierungsstand_H.AddDays(-j)).Day).ToString("00") & "." & ((Aktualisierungsstand_H.AddDays(-j)).Month).ToString("00") & "." & (Aktualisierungsstand_H.AddDays(-j).Year) & "|"
+                javascript += "da[dx++]=""" & ((Aktualisierungsstand_H.AddDays(-j)).Day).ToString("00") & "." & ((Aktualisierungsstand_H.AddDays(-j)).Month).ToString("00") & "." & (Aktualisierungsstand_H.AddDays(-j).Year) & "|"
                 If (Aktualisierungsstand_H.AddDays(-j)).Month = Val(monthBox.Text) Then
-                    month += (tempertrag_h(Aktualisierungsstand_H.AddDays(-j).Day) * 1000).ToString()
+                    javascript += (tempertrag_h(Aktualisierungsstand_H.AddDays(-j).Day) * 1000).ToString()
                 Else
-                    month += (Ertragswerte_H(Aktualisierungsstand_H.AddDays(-j).Day) * 1000).ToString()
+                    javascript += (Ertragswerte_H(Aktualisierungsstand_H.AddDays(-j).Day) * 1000).ToString()
                 End If
-                month += ";0000""" & vbCrLf
+                javascript += ";0000""" & vbCrLf
             Next
             out1 = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "days_hist.js", False, Encoding.ASCII)
-            out1.Write(month)
+            out1.Write(javascript)
             out1.Close()
             Try
                 ' Each upload has its own Try, so a failed first upload still lets the second one

@@ -47,57 +47,57 @@ Partial Public Class Form1
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick ' fragt im Timer die Zählerwerte ab und zeichnet sie in Form auf
         Static ErsterDurchlauf As Boolean = True
         Static ZeObj As Double = 0 ' letzter Wert zur Ermittlung der durchschnittlichen stromerzeugung
-        Dim ZeWert As Double
+        Dim Ertrag_kw As Double
         Static ZeitObj As DateTime ' Zeit des letzten Wertes
         Static Zeit As DateTime ' Zeit des aktuellen Wertes
-        Static Ertrag As Double
+        Static Zaehlerstand As Double
         If ErsterDurchlauf Then
             ' The interval setting is in seconds; the timer expects milliseconds.
             Timer3.Interval = My.Settings.AktIntervall * 1000
         End If
         If RadioButton1.Checked Then
-            Ertrag = Istwert(IstWertError)
+            Zaehlerstand = Istwert(IstWertError)
             ' Example: meter 12345.60, baseline 12300.00 in TextBox8, nothing since the reading
             ' gives 45.60.
-            ZeWert = Ertrag - Val(TextBox8.Text.Replace(",", ".")) - EinpSeitAblesung() ' Änderung 20110817
+            Ertrag_kw = Zaehlerstand - Val(TextBox8.Text.Replace(",", ".")) - EinpSeitAblesung() ' Änderung 20110817
             Zeit = Now
             If IstWertError Then
                 Label20.Text = "Fehler: keine Verbindung zum Photon Logger (Standort " & My.Settings.Standort & ")"
             Else
-                Label20.Text = ZeWert.ToString("###0.00") & "    (Aktualisiert: " & Now.ToString & ", Standort " & My.Settings.Standort & ")"
+                Label20.Text = Ertrag_kw.ToString("###0.00") & "    (Aktualisiert: " & Now.ToString & ", Standort " & My.Settings.Standort & ")"
                 ' Per-site divisor; the same divisor scales this site's series in the minute
                 ' chart.
-                Label25.Text = (ZeWert / 11.27).ToString("#0.00")
+                Label25.Text = (Ertrag_kw / 11.27).ToString("#0.00")
                 ' ZeObj = 0 means no earlier value yet, so the first reading only sets the
                 ' baseline for the rate, which is renewed once at least a minute has passed.
                 If ZeObj = 0 Or (Zeit - ZeitObj).TotalMinutes >= 1 Then
                     ' Example: a rise of 0.5 over 120 seconds gives 0.5 * 1000 / 120 * 3600 =
                     ' 15000.
-                    If Not ZeObj = 0 Then Label23.Text = ((ZeWert - ZeObj) * 1000 / (Zeit - ZeitObj).TotalSeconds * 3600).ToString("###0")
-                    ZeObj = ZeWert
+                    If Not ZeObj = 0 Then Label23.Text = ((Ertrag_kw - ZeObj) * 1000 / (Zeit - ZeitObj).TotalSeconds * 3600).ToString("###0")
+                    ZeObj = Ertrag_kw
                     ZeitObj = Zeit
                 End If
-                Label28.Text = Ertrag.ToString("#####.##")
+                Label28.Text = Zaehlerstand.ToString("#####.##")
                 ' The meter value taken as this site's starting point for the current output.
-                Zaehlerheute_h = Ertrag - ZeWert
+                Zaehlerheute_h = Zaehlerstand - Ertrag_kw
             End If
 
         ElseIf RadioButton2.Checked Then
-            Ertrag = Istwert(IstWertError)
-            ZeWert = Ertrag - Val(TextBox9.Text.Replace(",", ".")) - EinpSeitAblesung() ' Änderung 20110817
+            Zaehlerstand = Istwert(IstWertError)
+            Ertrag_kw = Zaehlerstand - Val(TextBox9.Text.Replace(",", ".")) - EinpSeitAblesung() ' Änderung 20110817
             Zeit = Now
             If IstWertError Then
                 Label20.Text = "Fehler: keine Verbindung zum Photon Logger (Standort " & My.Settings.Standort & ")"
             Else
-                Label20.Text = ZeWert.ToString("###0.00") & "    (Aktualisiert: " & Now.ToString & ", Standort " & My.Settings.Standort & ")"
-                Label25.Text = (ZeWert / 29.88).ToString("#0.00")
+                Label20.Text = Ertrag_kw.ToString("###0.00") & "    (Aktualisiert: " & Now.ToString & ", Standort " & My.Settings.Standort & ")"
+                Label25.Text = (Ertrag_kw / 29.88).ToString("#0.00")
                 If ZeObj = 0 Or (Zeit - ZeitObj).TotalMinutes >= 1 Then
-                    If Not ZeObj = 0 Then Label23.Text = ((ZeWert - ZeObj) * 1000 / (Zeit - ZeitObj).TotalSeconds * 3600).ToString("###0")
-                    ZeObj = ZeWert
+                    If Not ZeObj = 0 Then Label23.Text = ((Ertrag_kw - ZeObj) * 1000 / (Zeit - ZeitObj).TotalSeconds * 3600).ToString("###0")
+                    ZeObj = Ertrag_kw
                     ZeitObj = Zeit
                 End If
-                Label28.Text = Ertrag.ToString("#####.##")
-                Zaehlerheute_I1 = Ertrag - ZeWert
+                Label28.Text = Zaehlerstand.ToString("#####.##")
+                Zaehlerheute_I1 = Zaehlerstand - Ertrag_kw
             End If
 
         ElseIf RadioButton3.Checked Then
@@ -145,31 +145,31 @@ Partial Public Class Form1
             ' 10 minutes in milliseconds.
             Timer4.Interval = 10 * 60 * 1000
         End If
-        Dim nVal As Double
+        Dim Nachtstand As Double
         ' Between 21:00 and 06:59 the meter reading becomes the new baseline. Before midnight the
         ' stored day is tomorrow, after midnight today, so it always names the first day whose
         ' yield comes after the baseline.
         If (Now.Hour > 20 Or Now.Hour < 7) And RadioButton1.Checked Then
-            nVal = Istwert(IstWertError)
+            Nachtstand = Istwert(IstWertError)
             If Not IstWertError Then
                 If Now.Hour > 20 Then ' Vor Mitternacht schon den nächsten Tag festhalten
                     TextBox6.Text = Today.AddDays(1).Date.ToString
                 Else ' Nach Mitternacht noch den vergangegenen Tag beobachten
                     TextBox6.Text = Today.Date.ToString
                 End If
-                TextBox8.Text = nVal.ToString
+                TextBox8.Text = Nachtstand.ToString
 
             End If
         End If
         If (Now.Hour > 20 Or Now.Hour < 7) And RadioButton2.Checked Then
-            nVal = Istwert(IstWertError)
+            Nachtstand = Istwert(IstWertError)
             If Not IstWertError Then
                 If Now.Hour > 20 Then ' Vor Mitternacht schon den nächsten Tag festhalten
                     TextBox7.Text = Today.AddDays(1).Date.ToString
                 Else ' Nach Mitternacht noch den vergangegenen Tag beobachten
                     TextBox7.Text = Today.Date.ToString
                 End If
-                TextBox9.Text = nVal.ToString
+                TextBox9.Text = Nachtstand.ToString
 
             End If
         End If

@@ -259,8 +259,8 @@ Partial Public Class Form1
         Dim month_length As Integer
         month_length = Date.DaysInMonth(yearBox.Text, monthBox.Text)
 
-        Dim day_pocus As String
-        day_pocus = dayBox.Text
+        Dim xsicher As String
+        xsicher = dayBox.Text
 
         If WebStatus = "Idle" Then
 
@@ -291,7 +291,7 @@ Partial Public Class Form1
 
             ' Restores the day shown before the run.
             While WebStatus <> "Idle" : Application.DoEvents() : End While
-            dayBox.Text = day_pocus
+            dayBox.Text = xsicher
         End If
 
 
@@ -325,11 +325,11 @@ Partial Public Class Form1
 
         ' One Static flag is shared by TextBox8 and TextBox9, so only the first change across both
         ' boxes is ignored, not the first of each.
-        Static monat_gelesen As Boolean = True
+        Static exit_bit As Boolean = True
 
-        If monat_gelesen = True Then
+        If exit_bit = True Then
 
-            monat_gelesen = False
+            exit_bit = False
             Exit Sub
 
         Else
