@@ -601,14 +601,14 @@ Partial Public Class Form1
         Dim filenamezusatz As String
         ' With no year it returns without touching the arrays, and the month counts as a missing
         ' file.
-        If (yearBox.Text.ToString() = "") Then
+        If (yearBox.Text = "") Then
             DatenfileFehlt = True
             Exit Sub
         End If
 
         ' Example: id 5, year 2011 and month 3 give "5_2011_3_0_t.txt". The month is used as
         ' typed, without padding.
-        filenamezusatz = "_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_0_t.txt"
+        filenamezusatz = "_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt"
         Try
             Ertragswerte_H = readFileToArray(id_H & filenamezusatz, 32, 0, 3)
             Ertragswerte_I1 = readFileToArray(id_I1 & filenamezusatz, 32, 0, 3)

@@ -21,8 +21,6 @@ Partial Public Class Form1
     ''' </summary>
     Public Datenkonsistenz(3, 12) As Integer
 
-    Private d As Boolean
-
     Friend WithEvents monthChart As System.Windows.Forms.DataVisualization.Charting.Chart
     Friend WithEvents monthCompareChart As System.Windows.Forms.DataVisualization.Charting.Chart
     Friend WithEvents monthList As System.Windows.Forms.ListView
@@ -589,9 +587,9 @@ Partial Public Class Form1
 
 
         ' With an empty year box nothing is read, and the year counts as a missing file.
-        If yearBox.Text.ToString = "" Then DatenfileFehlt = True : Exit Sub
+        If yearBox.Text = "" Then DatenfileFehlt = True : Exit Sub
         Dim filenamezusatz As String
-        filenamezusatz = "_" + yearBox.Text.ToString() + "_0_0_m.txt"
+        filenamezusatz = "_" + yearBox.Text + "_0_0_m.txt"
 
         Try
             ErtragswerteM_H = readFileToArray(id_H & filenamezusatz, 13, 0, 2)

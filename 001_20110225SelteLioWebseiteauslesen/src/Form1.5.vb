@@ -301,12 +301,12 @@ Partial Public Class Form1
       dayBox.Enabled = False
 
       Dim file_vorhanden As Boolean
-      file_vorhanden = (IO.File.Exists(saveLocation.Text & "1596_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString _
-                & "_" & dayBox.Text.ToString & "_min.txt"))
-      file_vorhanden = file_vorhanden And (IO.File.Exists(saveLocation.Text & "1675_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString _
-                & "_" & dayBox.Text.ToString & "_min.txt"))
-      file_vorhanden = file_vorhanden And (IO.File.Exists(saveLocation.Text & "1665_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString _
-                & "_" & dayBox.Text.ToString & "_min.txt"))
+      file_vorhanden = (IO.File.Exists(saveLocation.Text & "1596_" & yearBox.Text & "_" & monthBox.Text _
+                & "_" & dayBox.Text & "_min.txt"))
+      file_vorhanden = file_vorhanden And (IO.File.Exists(saveLocation.Text & "1675_" & yearBox.Text & "_" & monthBox.Text _
+                & "_" & dayBox.Text & "_min.txt"))
+      file_vorhanden = file_vorhanden And (IO.File.Exists(saveLocation.Text & "1665_" & yearBox.Text & "_" & monthBox.Text _
+                & "_" & dayBox.Text & "_min.txt"))
 
       ' Fetches from the web if any of the three day files is missing. An unchecked CheckBox2
       ' forces a fetch even when all files exist.
@@ -395,7 +395,7 @@ Partial Public Class Form1
       Minutenwerte_I2(i) = 0
       Minutenwerte_H(i) = 0
     Next
-    filenamezusatz = "_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt"  ' Minutenwerte
+    filenamezusatz = "_" & yearBox.Text & "_" & monthBox.Text & "_" & dayBox.Text & "_min.txt"  ' Minutenwerte
     Try
       Minutenwerte_H = readFileToArray(id_H & filenamezusatz, 1500, -1, 5)
       Minutenwerte_I1 = readFileToArray(id_I1 & filenamezusatz, 1500, -1, 5)
@@ -408,8 +408,7 @@ Partial Public Class Form1
 
   Private Sub TextBox11_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dayBox.Leave
     Dim TageImMonat As Integer = Date.DaysInMonth(yearBox.Text, monthBox.Text)
-    Dim localvar As Integer = Val(dayBox.Text)
-    If localvar < 1 Or Val(dayBox.Text) > TageImMonat Then
+    If Val(dayBox.Text) < 1 Or Val(dayBox.Text) > TageImMonat Then
       dayBox.Text = "1"
     End If
   End Sub

@@ -171,7 +171,7 @@ Partial Public Class Form1
                     minuteCompareChart.Series.Add(DateTimePicker1.Text)
                     minuteCompareChart.Series(DateTimePicker1.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
                     DatenfileFehlt = False
-                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker1.Value), Anlage)
+                    Minutenvergleich_EinlesenAusFile(DateTimePicker1.Value, Anlage)
                     ' Minutenvergleich is one shared buffer, so each day must be plotted here
                     ' before the next read overwrites it. Indices 300 to 1200 give 901 points per
                     ' series.
@@ -188,7 +188,7 @@ Partial Public Class Form1
                     minuteCompareChart.Series(DateTimePicker2.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
 
                     DatenfileFehlt = False
-                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker2.Value), Anlage)
+                    Minutenvergleich_EinlesenAusFile(DateTimePicker2.Value, Anlage)
                     For Punkte As Integer = 300 To 1200
                         minuteCompareChart.Series(DateTimePicker2.Text).Points.AddY(Minutenvergleich(Punkte))
                     Next
@@ -201,7 +201,7 @@ Partial Public Class Form1
                     minuteCompareChart.Series(DateTimePicker3.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
 
                     DatenfileFehlt = False
-                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker3.Value), Anlage)
+                    Minutenvergleich_EinlesenAusFile(DateTimePicker3.Value, Anlage)
 
                     For Punkte As Integer = 300 To 1200
                         minuteCompareChart.Series(DateTimePicker3.Text).Points.AddY(Minutenvergleich(Punkte))

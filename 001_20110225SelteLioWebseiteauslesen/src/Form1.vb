@@ -33,11 +33,11 @@ Partial Public Class Form1
     Private Sub WebBrowser1_DocumentCompleted(Optional ByVal sender As System.Object = Nothing, Optional ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs = Nothing) Handles Browser.DocumentCompleted
         If WebStatus = "Photon" Then
             If Status = "Home: pv-log.com" Then
-                getFromPVLog(51, 1596)
+                getFromPVLog(51, id_H)
                 ' When checked, a second getFromPVLog call runs and the Pellarex login is skipped,
                 ' so the next load starts at the Suedhang login step.
                 If integoPVLogBox.Checked Then
-                    getFromPVLog(149, 1665)
+                    getFromPVLog(149, id_I2)
                     Status = "Suedhang: Loginseite angefordert"
                 Else
                     Status = "Pellarex: Loginseite angefordert"
@@ -92,7 +92,7 @@ Partial Public Class Form1
             ElseIf Status = "Pellarex: Monatsgrafik" Then
                 ' The value table is fetched only after this page has loaded. Its chartTitle
                 ' carries "WagWag", the marker the next step looks for.
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=" + monthBox.Text.ToString + "&y=" + yearBox.Text.ToString + "&LoggerID=00001675&lang=1&group=t&chartTitle=Pellarex_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001675&lang=1&group=t&chartTitle=Pellarex_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
                 Status = "Pellarex: Wertetabelle stop"
                 statusBox.Text = Status
@@ -110,7 +110,7 @@ Partial Public Class Form1
                     ' The file name mirrors the chart request: plant id, year, month, day 0, group
                     ' t. For year 2011 and month 2 it is 1675_2011_2_0_t.txt. The box texts go in
                     ' unchanged, so "02" gives a different name than "2".
-                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_0_t.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt"
                     Navigate(urlBox.Text)
                     Status = "Pellarex: Datenabruf"
                     statusBox.Text = Status
@@ -125,7 +125,7 @@ Partial Public Class Form1
                 ' saveLocation is prefixed without a separator, so it must end in one: "C:\Daten\"
                 ' gives "C:\Daten\1675_2011_2_0_t.txt". False overwrites an existing file of that
                 ' name.
-                writer = My.Computer.FileSystem.OpenTextFileWriter((saveLocation.Text) + "1675_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_0_t.txt", False)
+                writer = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt", False)
                 writer.Write(Daten)
                 writer.Close()
 
@@ -141,7 +141,7 @@ Partial Public Class Form1
             ElseIf Status = "Pellarex: Monatsgrafik 2" Then
                 ' The yearly table uses m=0 and group m, so for 2011 the file is
                 ' 1675_2011_0_0_m.txt.
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=0&y=" + yearBox.Text.ToString + "&LoggerID=00001675&lang=1&group=m&chartTitle=Pellarex_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=0&y=" + yearBox.Text + "&LoggerID=00001675&lang=1&group=m&chartTitle=Pellarex_WagWag;_"
                 Navigate(urlBox.Text)
                 Status = "Pellarex: Wertetabelle stop 2"
                 statusBox.Text = Status
@@ -153,7 +153,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Pellarex: Wertetabelle 2"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text.ToString + "_0_0_m.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text + "_0_0_m.txt"
                     Navigate(urlBox.Text)
                     Status = "Pellarex: Datenabruf 2"
                     statusBox.Text = Status
@@ -163,7 +163,7 @@ Partial Public Class Form1
                 Daten = Browser.Document.All().Item(0).OuterHtml
 
                 Dim writer As System.IO.StreamWriter
-                writer = My.Computer.FileSystem.OpenTextFileWriter((saveLocation.Text) + "1675_" + yearBox.Text.ToString + "_0_0_m.txt", False)
+                writer = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text + "_0_0_m.txt", False)
                 writer.Write(Daten)
                 writer.Close()
 
@@ -219,7 +219,7 @@ Partial Public Class Form1
                 statusBox.Text = Status
 
             ElseIf Status = "Suedhang: Monatsgrafik" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=" + monthBox.Text.ToString + "&y=" + yearBox.Text.ToString + "&LoggerID=00001665&lang=1&group=t&chartTitle=Suedhang_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001665&lang=1&group=t&chartTitle=Suedhang_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
                 Status = "Suedhang: Wertetabelle stop"
                 statusBox.Text = Status
@@ -232,7 +232,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Suedhang: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_0_t.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt"
                     Navigate(urlBox.Text)
                     Status = "Suedhang: Datenabruf"
                     statusBox.Text = Status
@@ -243,7 +243,7 @@ Partial Public Class Form1
 
                 Dim writer As System.IO.StreamWriter
                 ' Plant 1665 uses the same naming, e.g. 1665_2011_2_0_t.txt for February 2011.
-                writer = My.Computer.FileSystem.OpenTextFileWriter((saveLocation.Text) + "1665_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_0_t.txt", False)
+                writer = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt", False)
                 writer.Write(Daten)
                 writer.Close()
 
@@ -255,7 +255,7 @@ Partial Public Class Form1
                 statusBox.Text = Status
 
             ElseIf Status = "Suedhang: Monatsgrafik 2" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=0&y=" + yearBox.Text.ToString + "&LoggerID=00001665&lang=1&group=m&chartTitle=Suedhang_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=0&y=" + yearBox.Text + "&LoggerID=00001665&lang=1&group=m&chartTitle=Suedhang_WagWag;_"
                 Navigate(urlBox.Text)
                 Status = "Suedhang: Wertetabelle stop 2"
                 statusBox.Text = Status
@@ -267,7 +267,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Suedhang: Wertetabelle 2"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text.ToString + "_0_0_m.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text + "_0_0_m.txt"
                     Navigate(urlBox.Text)
                     Status = "Suedhang: Datenabruf 2"
                     statusBox.Text = Status
@@ -277,7 +277,7 @@ Partial Public Class Form1
                 Daten = Browser.Document.All().Item(0).OuterHtml
 
                 Dim writer As System.IO.StreamWriter
-                writer = My.Computer.FileSystem.OpenTextFileWriter((saveLocation.Text) + "1665_" + yearBox.Text.ToString + "_0_0_m.txt", False)
+                writer = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text + "_0_0_m.txt", False)
                 writer.Write(Daten)
                 writer.Close()
 
@@ -321,9 +321,9 @@ Partial Public Class Form1
             End If
         ElseIf WebStatus = "Minutenwerte" Then
             If Status = "Minutenwerte start" Then
-                ' The minute run starts with getFromPVLog(51, 1596) before the portal login; the
+                ' The minute run starts with getMinFromPVLog(51, id_H) before the portal login; the
                 ' day comes from dayBox.
-                getMinFromPVLog(51, 1596)
+                getMinFromPVLog(51, id_H)
                 Status = "Minutenwerte: Loginseite angefordert"
                 urlBox.Text = "https://photon-control.net/pages/index.aspx?lang=1&bla"
                 Navigate(urlBox.Text)
@@ -351,7 +351,7 @@ Partial Public Class Form1
             ElseIf Status = "Minutenwerte: Pellarex: Minutenwerte" Then
                 ' Minute values need dayBox as well. For day 25, month 2, year 2011 the file
                 ' fetched and saved is 1675_2011_2_25_min.txt.
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=" + dayBox.Text.ToString + "&m=" + monthBox.Text.ToString + "&y=" + yearBox.Text.ToString + "&LoggerID=00001675&lang=1&group=min&chartTitle=Pellarex_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=" + dayBox.Text + "&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001675&lang=1&group=min&chartTitle=Pellarex_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
                 Status = "Minutenwerte: Pellarex: Wertetabelle stop"
                 statusBox.Text = Status
@@ -364,7 +364,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Minutenwerte: Pellarex: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_" + dayBox.Text.ToString + "_min.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt"
                     Navigate(urlBox.Text)
                     Status = "Minutenwerte: Pellarex: Datenabruf"
                     statusBox.Text = Status
@@ -374,7 +374,7 @@ Partial Public Class Form1
                 Daten = Browser.Document.All().Item(0).OuterHtml
                 Dim writer As System.IO.StreamWriter
 
-                writer = My.Computer.FileSystem.OpenTextFileWriter((saveLocation.Text) + "1675_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_" + dayBox.Text.ToString + "_min.txt", False)
+                writer = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt", False)
                 writer.Write(Daten)
                 writer.Close()
 
@@ -387,7 +387,7 @@ Partial Public Class Form1
 
             ElseIf Status = "Minutenwerte: Suedhang: Minutenwerte" Then
                 ' Runs without a new login, in the session opened for Pellarex.
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=" + dayBox.Text.ToString + "&m=" + monthBox.Text.ToString + "&y=" + yearBox.Text.ToString + "&LoggerID=00001665&lang=1&group=min&chartTitle=Suedhang_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=" + dayBox.Text + "&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001665&lang=1&group=min&chartTitle=Suedhang_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
                 Status = "Minutenwerte: Suedhang: Wertetabelle stop"
                 statusBox.Text = Status
@@ -399,7 +399,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Minutenwerte: Suedhang: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_" + dayBox.Text.ToString + "_min.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt"
                     Navigate(urlBox.Text)
                     Status = "Minutenwerte: Suedhang: Datenabruf"
                     statusBox.Text = Status
@@ -411,7 +411,7 @@ Partial Public Class Form1
                 Dim writer As System.IO.StreamWriter
                 ' The same name pattern for plant 1665: 1665_2011_2_25_min.txt for the example
                 ' date.
-                writer = My.Computer.FileSystem.OpenTextFileWriter((saveLocation.Text) + "1665_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_" + dayBox.Text.ToString + "_min.txt", False)
+                writer = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt", False)
                 writer.Write(Daten)
                 writer.Close()
 

@@ -92,7 +92,7 @@ Partial Public Class Form1
 
 
             ElseIf Status = "Pellarex: Monatsgrafik" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=" + monthBox.Text.ToString() + "&y=" + yearBox.Text.ToString() + "&LoggerID=00001675&lang=1&group=t&chartTitle=Pellarex_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001675&lang=1&group=t&chartTitle=Pellarex_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
 
                 Status = "Pellarex: Wertetabelle stop"
@@ -106,7 +106,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Pellarex: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_0_t.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt"
                     Navigate(urlBox.Text)
                     Status = "Pellarex: Datenabruf"
                     statusBox.Text = Status
@@ -116,7 +116,7 @@ Partial Public Class Form1
             ElseIf Status = "Pellarex: Datenabruf" Then
                 Daten = Browser.Document.All.Item(0).OuterHtml
                 Dim sw As StreamWriter
-                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_0_t.txt", False)
+                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt", False)
                 sw.Write(Daten)
                 sw.Close()
                 statusBox.Text = Daten
@@ -129,7 +129,7 @@ Partial Public Class Form1
 
 
             ElseIf Status = "Pellarex: Monatsgrafik 2" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=0&y=" + yearBox.Text.ToString() + "&LoggerID=00001675&lang=1&group=m&chartTitle=Pellarex_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=0&m=0&y=" + yearBox.Text + "&LoggerID=00001675&lang=1&group=m&chartTitle=Pellarex_WagWag;_"
                 Navigate(urlBox.Text)
 
                 Status = "Pellarex: Wertetabelle stop 2"
@@ -143,7 +143,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Pellarex: Wertetabelle 2"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text.ToString() + "_0_0_m.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text + "_0_0_m.txt"
                     Navigate(urlBox.Text)
                     Status = "Pellarex: Datenabruf 2"
                     statusBox.Text = Status
@@ -153,7 +153,7 @@ Partial Public Class Form1
             ElseIf Status = "Pellarex: Datenabruf 2" Then
                 Daten = Browser.Document.All.Item(0).OuterHtml
                 Dim sw As StreamWriter
-                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text.ToString() + "_0_0_m.txt", False)
+                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text + "_0_0_m.txt", False)
                 sw.Write(Daten)
                 sw.Close()
                 statusBox.Text = Daten
@@ -227,7 +227,7 @@ Partial Public Class Form1
 
 
             ElseIf Status = "Verein Nord: Monatsgrafik" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=" + monthBox.Text.ToString() + "&y=" + yearBox.Text.ToString() + "&LoggerID=00001665&lang=1&group=t&chartTitle=Verein_Nord_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001665&lang=1&group=t&chartTitle=Verein_Nord_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
 
                 Status = "Verein Nord: Wertetabelle stop"
@@ -241,7 +241,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Verein Nord: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_0_t.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt"
                     Navigate(urlBox.Text)
                     Status = "Verein Nord: Datenabruf"
                     statusBox.Text = Status
@@ -251,7 +251,7 @@ Partial Public Class Form1
             ElseIf Status = "Verein Nord: Datenabruf" Then
                 Daten = Browser.Document.All.Item(0).OuterHtml
                 Dim sw As StreamWriter
-                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_0_t.txt", False)
+                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt", False)
                 sw.Write(Daten)
                 sw.Close()
                 statusBox.Text = Daten
@@ -265,7 +265,7 @@ Partial Public Class Form1
 
 
             ElseIf Status = "Verein Nord: Monatsgrafik 2" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=0&y=" + yearBox.Text.ToString() + "&LoggerID=00001665&lang=1&group=m&chartTitle=Verein_Nord_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=0&m=0&y=" + yearBox.Text + "&LoggerID=00001665&lang=1&group=m&chartTitle=Verein_Nord_WagWag;_"
                 Navigate(urlBox.Text)
 
                 Status = "Verein Nord: Wertetabelle stop 2"
@@ -279,7 +279,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Verein Nord: Wertetabelle 2"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text.ToString() + "_0_0_m.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text + "_0_0_m.txt"
                     Navigate(urlBox.Text)
                     Status = "Verein Nord: Datenabruf 2"
                     statusBox.Text = Status
@@ -289,7 +289,7 @@ Partial Public Class Form1
             ElseIf Status = "Verein Nord: Datenabruf 2" Then
                 Daten = Browser.Document.All.Item(0).OuterHtml
                 Dim sw As StreamWriter
-                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text.ToString() + "_0_0_m.txt", False)
+                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text + "_0_0_m.txt", False)
                 sw.Write(Daten)
                 sw.Close()
                 statusBox.Text = Daten
@@ -371,7 +371,7 @@ Partial Public Class Form1
 
 
             ElseIf Status = "Minutenwerte: Home: Minutenwerte" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1596&d=" + dayBox.Text.ToString() + "&m=" + monthBox.Text.ToString() + "&y=" + yearBox.Text.ToString() + "&LoggerID=00001596&lang=1&group=min&chartTitle=Zenlalio_Brinoro_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1596&d=" + dayBox.Text + "&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001596&lang=1&group=min&chartTitle=Zenlalio_Brinoro_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
 
                 Status = "Minutenwerte: Home: Wertetabelle stop"
@@ -385,7 +385,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Minutenwerte: Home: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1596_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_" + dayBox.Text.ToString + "_min.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1596_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt"
                     Navigate(urlBox.Text)
                     Status = "Minutenwerte: Home: Datenabruf"
                     statusBox.Text = Status
@@ -395,7 +395,7 @@ Partial Public Class Form1
             ElseIf Status = "Minutenwerte: Home: Datenabruf" Then
                 Daten = Browser.Document.All.Item(0).OuterHtml
                 Dim sw As StreamWriter
-                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1596_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_" + dayBox.Text.ToString + "_min.txt", False)
+                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1596_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt", False)
                 sw.Write(Daten)
                 sw.Close()
                 statusBox.Text = Daten
@@ -433,7 +433,7 @@ Partial Public Class Form1
 
 
             ElseIf Status = "Minutenwerte: Pellarex: Minutenwerte" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=" + dayBox.Text.ToString + "&m=" + monthBox.Text.ToString() + "&y=" + yearBox.Text.ToString() + "&LoggerID=00001675&lang=1&group=min&chartTitle=Pellarex_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1675&d=" + dayBox.Text + "&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001675&lang=1&group=min&chartTitle=Pellarex_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
 
                 Status = "Minutenwerte: Pellarex: Wertetabelle stop"
@@ -447,7 +447,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Minutenwerte: Pellarex: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_" + dayBox.Text.ToString + "_min.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1675_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt"
                     Navigate(urlBox.Text)
                     Status = "Minutenwerte: Pellarex: Datenabruf"
                     statusBox.Text = Status
@@ -456,7 +456,7 @@ Partial Public Class Form1
             ElseIf Status = "Minutenwerte: Pellarex: Datenabruf" Then
                 Daten = Browser.Document.All.Item(0).OuterHtml
                 Dim sw As StreamWriter
-                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_" + dayBox.Text.ToString + "_min.txt", False)
+                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1675_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt", False)
                 sw.Write(Daten)
                 sw.Close()
                 statusBox.Text = Daten
@@ -469,7 +469,7 @@ Partial Public Class Form1
                 statusBox.Text = Status
 
             ElseIf Status = "Minutenwerte: Verein Nord: Minutenwerte" Then
-                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=" + dayBox.Text.ToString + "&m=" + monthBox.Text.ToString() + "&y=" + yearBox.Text.ToString() + "&LoggerID=00001665&lang=1&group=min&chartTitle=Verein_Nord_Solaranlage_WagWag;_"
+                urlBox.Text = "https://photon-control.net/pages/chartdata.aspx?id=1665&d=" + dayBox.Text + "&m=" + monthBox.Text + "&y=" + yearBox.Text + "&LoggerID=00001665&lang=1&group=min&chartTitle=Verein_Nord_Solaranlage_WagWag;_"
                 Navigate(urlBox.Text)
 
                 Status = "Minutenwerte: Verein Nord: Wertetabelle stop"
@@ -483,7 +483,7 @@ Partial Public Class Form1
                 ElseIf Browser.DocumentText.Contains("WagWag") Then
                     Status = "Minutenwerte: Verein Nord: Wertetabelle"
                     statusBox.Text = Status
-                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_" + dayBox.Text.ToString + "_min.txt"
+                    urlBox.Text = "https://photon-control.net/WebCharts/1665_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt"
                     Navigate(urlBox.Text)
                     Status = "Minutenwerte: Verein Nord: Datenabruf"
                     statusBox.Text = Status
@@ -492,7 +492,7 @@ Partial Public Class Form1
             ElseIf Status = "Minutenwerte: Verein Nord: Datenabruf" Then
                 Daten = Browser.Document.All.Item(0).OuterHtml
                 Dim sw As StreamWriter
-                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text.ToString() + "_" + monthBox.Text.ToString() + "_" + dayBox.Text.ToString + "_min.txt", False)
+                sw = My.Computer.FileSystem.OpenTextFileWriter(saveLocation.Text + "1665_" + yearBox.Text + "_" + monthBox.Text + "_" + dayBox.Text + "_min.txt", False)
                 sw.Write(Daten)
                 sw.Close()
                 statusBox.Text = Daten

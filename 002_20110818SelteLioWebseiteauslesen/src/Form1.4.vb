@@ -34,7 +34,6 @@ Partial Public Class Form1
         Dim u, v, w, x, y, z, a, b, c As Double
         Dim subitem As ListViewItem
         Dim Datenwerte() As String
-        Dim rgb_green As System.Drawing.Color
 
         'liest die Monatsdaten auf die Arrays Ertragswerte_H, Ertragswerte_I1 und Ertragswerte_I2 ein
         DatenfileFehlt = False
@@ -314,7 +313,6 @@ Partial Public Class Form1
 
         Dim subitem As ListViewItem
         Dim Datenwerte() As String
-        Dim rgb_green As System.Drawing.Color
 
         'liest die Monatsdaten auf die Arrays Ertragswerte_H, Ertragswerte_I1 und Ertragswerte_I2 ein
         DatenfileFehlt = False
@@ -524,12 +522,12 @@ Partial Public Class Form1
 
         Dim filenamezusatz As String
         ' With an empty year nothing is read, and the year counts as a missing file.
-        If yearBox.Text.ToString = "" Then DatenfileFehlt = True : Exit Sub
+        If yearBox.Text = "" Then DatenfileFehlt = True : Exit Sub
         ' Month and year go into the name as typed, so "8" and "08" name different files.
         ' saveLocation must end with a path separator because nothing is inserted between it and
         ' the id. Example: id 123, year 2011 and month 8 give 123_2011_8_0_t.txt after
         ' saveLocation.
-        filenamezusatz = "_" + yearBox.Text.ToString + "_" + monthBox.Text.ToString + "_0_t.txt"
+        filenamezusatz = "_" + yearBox.Text + "_" + monthBox.Text + "_0_t.txt"
 
         Try
             'id_H id_I1 id_I2 

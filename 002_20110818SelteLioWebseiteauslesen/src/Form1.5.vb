@@ -472,10 +472,10 @@ Partial Public Class Form1
     Private Sub Datenwerte_Jahr_EinlesenAusFile()
         Dim Monatsdatenfilename As String
         ' With an empty year box nothing is read, and the year counts as a missing file.
-        If yearBox.Text.ToString = "" Then DatenfileFehlt = True : Exit Sub
+        If yearBox.Text = "" Then DatenfileFehlt = True : Exit Sub
         ' The path is saveLocation, the plant id and this suffix joined directly, e.g. id 7 and
         ' year 2012 give "7_2012_0_0_m.txt". saveLocation must therefore end with a separator.
-        Monatsdatenfilename = "_" & yearBox.Text.ToString & "_0_0_m.txt"      'in Jahresdaten steht das Jahr in der Mitte, 
+        Monatsdatenfilename = "_" & yearBox.Text & "_0_0_m.txt"      'in Jahresdaten steht das Jahr in der Mitte, 
         Try
             ErtragswerteM_H = readFileToArray(saveLocation.Text & id_H & Monatsdatenfilename, 13, 0, 2)      'Die Werte einlesen
             ErtragswerteM_I1 = readFileToArray(saveLocation.Text & id_I1 & Monatsdatenfilename, 13, 0, 2)

@@ -230,8 +230,8 @@ Partial Public Class Form1
         ' Month and year come from yesterday, so on the 1st the previous month is shown, matching
         ' the check in AktualisierungPrüfen. They are set before Grafikaktualisierung, whose
         ' status check reads monthBox.
-        monthBox.Text = (Today.AddDays(-1).Month).ToString
-        yearBox.Text = (Today.AddDays(-1).Year).ToString
+        monthBox.Text = Today.AddDays(-1).Month.ToString
+        yearBox.Text = Today.AddDays(-1).Year.ToString
         DatenkorrekturwerteEinlesen()
         Grafikaktualisierung()
         NotifyAnzeigen()
@@ -403,14 +403,14 @@ Partial Public Class Form1
                 ' Earlier months are dated with their last day from DaysInMonth, so February gets
                 ' 28 or 29. The day of the first entry is not zero-padded, while the daily entries
                 ' are.
-                javascript += "mo[mx++]=""" & System.DateTime.DaysInMonth((Today.AddDays(-1).AddMonths(-i).Year), (Today.AddDays(-1).AddMonths(-i).Month)) & "." & Today.AddDays(-1).AddMonths(-i).Month.ToString("00") & "." & Today.AddDays(-1).AddMonths(-i).Year & "|"
+                javascript += "mo[mx++]=""" & System.DateTime.DaysInMonth(Today.AddDays(-1).AddMonths(-i).Year, Today.AddDays(-1).AddMonths(-i).Month) & "." & Today.AddDays(-1).AddMonths(-i).Month.ToString("00") & "." & Today.AddDays(-1).AddMonths(-i).Year & "|"
                 ' yearBox holds the year of the latest Home value here. Months falling in another
                 ' year are read from VorjahrErtragswerteM_H; with yesterday in February, i = 2
                 ' gives December of the year before.
                 If Today.AddDays(-1).AddMonths(-i).Year = Val(yearBox.Text) Then
-                    javascript += (ErtragswerteM_H((Today.AddDays(-1).AddMonths(-i).Month)) * 1000).ToString()
+                    javascript += (ErtragswerteM_H(Today.AddDays(-1).AddMonths(-i).Month) * 1000).ToString()
                 Else
-                    javascript += (VorjahrErtragswerteM_H((Today.AddDays(-1).AddMonths(-i).Month)) * 1000).ToString()
+                    javascript += (VorjahrErtragswerteM_H(Today.AddDays(-1).AddMonths(-i).Month) * 1000).ToString()
                 End If
                 javascript += """" & vbCrLf
             Next
@@ -426,17 +426,17 @@ Partial Public Class Form1
             For i = 1 To 31
                 tempertrag_h(i) = Ertragswerte_H(i)
             Next
-            monthBox.Text = ((Aktualisierungsstand_H.AddMonths(-1)).Month).ToString
-            yearBox.Text = ((Aktualisierungsstand_H.AddMonths(-1)).Year).ToString
+            monthBox.Text = Aktualisierungsstand_H.AddMonths(-1).Month.ToString
+            yearBox.Text = Aktualisierungsstand_H.AddMonths(-1).Year.ToString
             Tagesgrafik()
             ' Only the month is set back, for the comparison below. Days of the reference month
             ' come from the copy, earlier days from the previous month's values. The 27 days (j =
             ' 0 to 26) span at most these two months.
-            monthBox.Text = ((Aktualisierungsstand_H.Month)).ToString
+            monthBox.Text = Aktualisierungsstand_H.Month.ToString
             For j = 0 To 26
 
-                javascript += "da[dx++]=""" & ((Aktualisierungsstand_H.AddDays(-j)).Day).ToString("00") & "." & ((Aktualisierungsstand_H.AddDays(-j)).Month).ToString("00") & "." & (Aktualisierungsstand_H.AddDays(-j).Year) & "|"
-                If (Aktualisierungsstand_H.AddDays(-j)).Month = Val(monthBox.Text) Then
+                javascript += "da[dx++]=""" & Aktualisierungsstand_H.AddDays(-j).Day.ToString("00") & "." & Aktualisierungsstand_H.AddDays(-j).Month.ToString("00") & "." & Aktualisierungsstand_H.AddDays(-j).Year & "|"
+                If Aktualisierungsstand_H.AddDays(-j).Month = Val(monthBox.Text) Then
                     javascript += (tempertrag_h(Aktualisierungsstand_H.AddDays(-j).Day) * 1000).ToString()
                 Else
                     javascript += (Ertragswerte_H(Aktualisierungsstand_H.AddDays(-j).Day) * 1000).ToString()

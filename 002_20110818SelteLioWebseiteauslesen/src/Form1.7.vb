@@ -330,12 +330,12 @@ Partial Public Class Form1
             ' Files are read only when all three device files exist and CheckBox2 is checked;
             ' otherwise the values come from the web page. saveLocation must end with a path
             ' separator, since it is joined directly to the file name.
-            If Not (File.Exists(saveLocation.Text & "1596_" & yearBox.Text.ToString & "_" & _
-                           monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt") And _
-                           File.Exists(saveLocation.Text & "1675_" & yearBox.Text.ToString & "_" & _
-                           monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt") And _
-                           File.Exists(saveLocation.Text & "1665_" & yearBox.Text.ToString & "_" & _
-                           monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt")) _
+            If Not (File.Exists(saveLocation.Text & "1596_" & yearBox.Text & "_" & _
+                           monthBox.Text & "_" & dayBox.Text & "_min.txt") And _
+                           File.Exists(saveLocation.Text & "1675_" & yearBox.Text & "_" & _
+                           monthBox.Text & "_" & dayBox.Text & "_min.txt") And _
+                           File.Exists(saveLocation.Text & "1665_" & yearBox.Text & "_" & _
+                           monthBox.Text & "_" & dayBox.Text & "_min.txt")) _
                            Or Not CheckBox2.Checked Then ' Für die drei Geräte, wenn welche fehlen ladet dieser Prozess normal aus der Internetseite aktualisiert
                 aktDatum = aktDatum.AddDays(CInt(dayBox.Text) - aktDatum.Day) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen
                 aktDatum = aktDatum.AddMonths(CInt(monthBox.Text) - aktDatum.Month) ' Aktuelles Datum für differenz-Berechnung zum letzten Aktualisierungsstand auf Zahl der Abhol-Variablen anpassen

@@ -42,8 +42,8 @@ Partial Public Class Form1
 
         '************************Minutenwerte einlesen, dabei nur gültige Einträge lesen (stunde > 0)*************************
         ' andere Hälfe P_DC*****************
-        If System.IO.File.Exists(saveLocation.Text & "1596_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt") = True Then
-            Using MyReader As New TextFieldParser(saveLocation.Text & "1596_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt")
+        If System.IO.File.Exists(saveLocation.Text & "1596_" & yearBox.Text & "_" & monthBox.Text & "_" & dayBox.Text & "_min.txt") = True Then
+            Using MyReader As New TextFieldParser(saveLocation.Text & "1596_" & yearBox.Text & "_" & monthBox.Text & "_" & dayBox.Text & "_min.txt")
                 MyReader.TextFieldType = FieldType.Delimited
                 MyReader.SetDelimiters(";")
 
@@ -105,8 +105,8 @@ Partial Public Class Form1
         End If
 
         ' I-----------
-        If System.IO.File.Exists(saveLocation.Text & "1675_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt") = True Then
-            Using MyReader As New TextFieldParser(saveLocation.Text & "1675_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt")
+        If System.IO.File.Exists(saveLocation.Text & "1675_" & yearBox.Text & "_" & monthBox.Text & "_" & dayBox.Text & "_min.txt") = True Then
+            Using MyReader As New TextFieldParser(saveLocation.Text & "1675_" & yearBox.Text & "_" & monthBox.Text & "_" & dayBox.Text & "_min.txt")
                 MyReader.TextFieldType = FieldType.Delimited
                 MyReader.SetDelimiters(";")
 
@@ -160,8 +160,8 @@ Partial Public Class Form1
 
 
         ' I-----------
-        If System.IO.File.Exists(saveLocation.Text & "1665_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt") = True Then
-            Using MyReader As New TextFieldParser(saveLocation.Text & "1665_" & yearBox.Text.ToString & "_" & monthBox.Text.ToString & "_" & dayBox.Text.ToString & "_min.txt")
+        If System.IO.File.Exists(saveLocation.Text & "1665_" & yearBox.Text & "_" & monthBox.Text & "_" & dayBox.Text & "_min.txt") = True Then
+            Using MyReader As New TextFieldParser(saveLocation.Text & "1665_" & yearBox.Text & "_" & monthBox.Text & "_" & dayBox.Text & "_min.txt")
                 MyReader.TextFieldType = FieldType.Delimited
                 MyReader.SetDelimiters(";")
 
@@ -393,7 +393,7 @@ Partial Public Class Form1
                     minuteCompareChart.Series.Add(DateTimePicker1.Text)
                     minuteCompareChart.Series(DateTimePicker1.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
                     DatenfileFehlt = False
-                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker1.Value), Anlage)
+                    Minutenvergleich_EinlesenAusFile(DateTimePicker1.Value, Anlage)
                     ' Minutenvergleich is one shared buffer, so each day must be plotted here
                     ' before the next read overwrites it. Indices 300 to 1200 give 901 points per
                     ' series.
@@ -410,7 +410,7 @@ Partial Public Class Form1
                     minuteCompareChart.Series(DateTimePicker2.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
 
                     DatenfileFehlt = False
-                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker2.Value), Anlage)
+                    Minutenvergleich_EinlesenAusFile(DateTimePicker2.Value, Anlage)
                     For Punkte As Integer = 300 To 1200
                         minuteCompareChart.Series(DateTimePicker2.Text).Points.AddY(Minutenvergleich(Punkte))
                     Next
@@ -423,7 +423,7 @@ Partial Public Class Form1
                     minuteCompareChart.Series(DateTimePicker3.Text).ChartType = DataVisualization.Charting.SeriesChartType.Line
 
                     DatenfileFehlt = False
-                    Minutenvergleich_EinlesenAusFile(CDate(DateTimePicker3.Value), Anlage)
+                    Minutenvergleich_EinlesenAusFile(DateTimePicker3.Value, Anlage)
 
                     For Punkte As Integer = 300 To 1200
                         minuteCompareChart.Series(DateTimePicker3.Text).Points.AddY(Minutenvergleich(Punkte))

@@ -341,8 +341,7 @@ Partial Public Class Form1
         For i = 1 To kwAZ
             If Val(yearBox.Text) = kw(i).j Then
                 If kw(i).t = 0 Then
-                    Dim anl As String = kw(i).a
-                    Select Case anl
+                    Select Case kw(i).a
                         Case "PV1"
                             PV1.Monatsertrag(kw(i).m) = kw(i).w
                         Case "PV2"
@@ -407,8 +406,7 @@ Partial Public Class Form1
                             kw(i).a = currentRow(3)
                             ' Field 4 uses a decimal comma in the file, or a dot that split it
                             ' in two. It is converted here because Val only reads a dot.
-                            currentRow(4) = String.Join(".", currentRow, 4, currentRow.Length - 4).Replace(",", ".")
-                            kw(i).w = Val(currentRow(4))
+                            kw(i).w = Val(String.Join(".", currentRow, 4, currentRow.Length - 4).Replace(",", "."))
                             i = i + 1
                         End If
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
