@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
-''' Die Web-Abrufe (issue 6) gegen die Stand-ins: die Browser-Engine stubs/Browser
+''' Die Web-Abrufe gegen die Stand-ins: die Browser-Engine stubs/Browser
 ''' (MONO_BROWSER_ENGINE=webkit) und den Portal-Server stubs/Portale, den jeder Test auf einem
 ''' eigenen Port startet und über http_proxy anspricht; kein echter Host wird erreicht. Hier die Hilfen
 ''' und die Tests, die in beiden Teilen gleich laufen.

@@ -2,10 +2,6 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
 #Region "Initialized Components"
-    ''' <summary>
-    ''' WithEvents lets Handles clauses bind to these controls. Assigning a new object to one of
-    ''' these fields moves those handlers to the new object and detaches them from the old one.
-    ''' </summary>
     Friend WithEvents urlBox As System.Windows.Forms.TextBox
     ''' <summary>
     ''' WebBrowser must only be touched from the STA thread that created it.
@@ -74,10 +70,6 @@ Partial Public Class Form1
     ''' A NotifyIcon can linger in the tray after exit unless it is hidden or disposed.
     ''' </summary>
     Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
-    ''' <summary>
-    ''' From here on the types are written without a namespace. They compile only while
-    ''' System.Windows.Forms is imported, unlike the fully qualified declarations above.
-    ''' </summary>
     Friend WithEvents GroupBox1 As GroupBox
     Friend WithEvents Label3 As Label
     Friend WithEvents Label10 As Label

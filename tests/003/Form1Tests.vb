@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports _2011_02_25_SelteLio_Webseite_auslesen
 Imports Einst = _2011_02_25_SelteLio_Webseite_auslesen.My.MySettings
 
-' Tests für Teil 003 (Issue 5): Start, Schließen, saveLocation, Korrekturwerte.txt, Datenkorrektur.
+' Tests für Teil 003: Start, Schließen, saveLocation, Korrekturwerte.txt, Datenkorrektur.
 ' Laufen unter Mono mit DISPLAY (Xvfb), MONO_IOMAP=all, LANG=de_DE.UTF-8 und HOME auf einem Wegwerfordner.
 Public Class Form1Tests
     Implements IDisposable
