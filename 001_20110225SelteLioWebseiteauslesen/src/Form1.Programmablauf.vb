@@ -303,7 +303,7 @@ Partial Public Class Form1
         End Try
     End Function
 
-    Private Sub WebBrowser1_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Browser.NewWindow
+    Private Sub Browser_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Browser.NewWindow
         Dim message As StringBuilder = New StringBuilder
         ' Only reports whether the new window will be cancelled; e.Cancel is not changed.
         message.AppendFormat("{0} = {1}", "Cancel", e.Cancel)

@@ -352,7 +352,7 @@ Partial Public Class Form1
         dayChart.Invalidate()
 
     End Sub
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Navigate(urlBox.Text)
         refreshButton.Enabled = True
 

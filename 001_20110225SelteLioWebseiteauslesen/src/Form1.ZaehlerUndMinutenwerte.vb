@@ -292,7 +292,7 @@ Partial Public Class Form1
     statusBox.Text = ""
   End Sub
 
-  Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles minuteRefreshButton.Click
+  Private Sub minuteRefreshButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles minuteRefreshButton.Click
     Dim datum As Date  ' datum.day, datum.month, datum.year als Ausgangsdatum für die Färfrage der Minutenwerte
     If WebStatus = "Idle" Then
       minuteRefreshButton.Enabled = False ' solange die Minutenwerte nicht da sind, diesen Button deaktivieren
@@ -406,14 +406,14 @@ Partial Public Class Form1
     End Try
   End Sub
 
-  Private Sub TextBox11_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dayBox.Leave
+  Private Sub dayBox_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles dayBox.Leave
     Dim TageImMonat As Integer = Date.DaysInMonth(yearBox.Text, monthBox.Text)
     If Val(dayBox.Text) < 1 Or Val(dayBox.Text) > TageImMonat Then
       dayBox.Text = "1"
     End If
   End Sub
 
-  Private Sub TextBox11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dayBox.KeyDown
+  Private Sub dayBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dayBox.KeyDown
 
     If e.KeyCode = Keys.Enter Then
       e.SuppressKeyPress = True

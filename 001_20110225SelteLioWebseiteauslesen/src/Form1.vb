@@ -30,7 +30,7 @@ Partial Public Class Form1
     ''' both where it is set and where it is tested. The parameters are optional and unused, so the
     ''' handler can also be called directly without a load event.
     ''' </summary>
-    Private Sub WebBrowser1_DocumentCompleted(Optional ByVal sender As System.Object = Nothing, Optional ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs = Nothing) Handles Browser.DocumentCompleted
+    Private Sub Browser_DocumentCompleted(Optional ByVal sender As System.Object = Nothing, Optional ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs = Nothing) Handles Browser.DocumentCompleted
         If WebStatus = "Photon" Then
             If Status = "Home: pv-log.com" Then
                 getFromPVLog(51, id_H)

@@ -26,13 +26,13 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub webBrowser1_Navigated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserNavigatedEventArgs) Handles Browser.Navigated
+    Private Sub Browser_Navigated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserNavigatedEventArgs) Handles Browser.Navigated
         urlBox.Text = Browser.Url.ToString()
 
 
     End Sub
 
-    Private Sub TextBox1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles urlBox.KeyDown
+    Private Sub urlBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles urlBox.KeyDown
         If e.KeyCode = Keys.Enter Then
             Navigate(urlBox.Text)
         End If
@@ -53,7 +53,7 @@ Partial Public Class Form1
         If WebStatus = "Idle" Then
             WebStatus = "Photon"
             Status = "Home: pv-log.com"
-            WebBrowser1_DocumentCompleted(Nothing, Nothing)
+            Browser_DocumentCompleted(Nothing, Nothing)
 
             statusBox.Text = Status
             refreshButton.Enabled = False

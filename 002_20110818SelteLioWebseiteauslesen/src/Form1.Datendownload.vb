@@ -4,7 +4,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub WebBrowser1_DocumentCompleted(Optional ByVal sender As System.Object = Nothing, Optional ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs = Nothing) Handles Browser.DocumentCompleted
+    Private Sub Browser_DocumentCompleted(Optional ByVal sender As System.Object = Nothing, Optional ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs = Nothing) Handles Browser.DocumentCompleted
 
         If WebStatus = "Photon" Then
             If Status = "Home: pv-log.com" Then

@@ -224,7 +224,7 @@ Partial Public Class Form1
     '####################################################################################################
 
 
-    Private Sub TextBox11_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dayBox.Leave
+    Private Sub dayBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dayBox.Leave
         Dim month_length As Integer
         ' DaysInMonth converts the box texts implicitly, and a non-numeric year or month throws.
         ' Year 2012 and month 2 give 29, so day 30 is reset to 1.
@@ -232,7 +232,7 @@ Partial Public Class Form1
         If Val(dayBox.Text) < 1 Or Val(dayBox.Text) > month_length Then dayBox.Text = "1"
     End Sub
 
-    Private Sub TextBox11_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dayBox.KeyDown
+    Private Sub dayBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dayBox.KeyDown
 
         If e.KeyCode = Keys.Enter Then
 

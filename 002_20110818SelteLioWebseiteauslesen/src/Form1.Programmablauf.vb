@@ -326,7 +326,7 @@ Partial Public Class Form1
         End Try
     End Function
 
-    Private Sub WebBrowser1_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Browser.NewWindow
+    Private Sub Browser_NewWindow(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Browser.NewWindow
 
         Dim sb As New System.Text.StringBuilder
 

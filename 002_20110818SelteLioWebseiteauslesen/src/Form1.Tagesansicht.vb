@@ -294,7 +294,7 @@ Partial Public Class Form1
 
 
     '---------------------------------------------------------------
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Navigate to the URL currently specified in the TextBox.
         Navigate(urlBox.Text)
 

@@ -315,7 +315,7 @@ Partial Public Class Form1
         statusBox.Text = ""
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles minuteRefreshButton.Click
+    Private Sub minuteRefreshButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles minuteRefreshButton.Click
         ' ruft den Inhalt, wenn das Minutenfile vorhanden ist, aus dem File selber ab. Sonst wird die Seite in der Webseite aktualisiert.
         ' setzt bei vorhandenen Daten oder nach ausgeführtem Leseversuch die diversen Komponenten wieder wirksam, welche beim Minutenwertabholversuch
         ' gesperrt wurden
