@@ -34,7 +34,7 @@ Partial Public Class Form1
         Dim i As Integer
         Dim j As Integer
         Dim lvi, lvi3, lvi_last As ListViewItem
-        Dim lvi_Vorjahr As ListViewItem
+        Dim lvi_Jahr As ListViewItem
         Dim lvi_VJR As ListViewItem
         ' Rows 0–11 are months, 12 the sum, 13 the year percent, 14 the year value and 15 the
         ' rolling year. Every slot must be filled before AddRange.
@@ -233,8 +233,8 @@ Partial Public Class Form1
         strings3(8) = ertrJahr_Month_I1.ToString("###")
         strings3(9) = ertrJahr_Month_I2.ToString("###")
 
-        lvi_Vorjahr = New ListViewItem(strings3)
-        view(14) = lvi_Vorjahr
+        lvi_Jahr = New ListViewItem(strings3)
+        view(14) = lvi_Jahr
 
 
 

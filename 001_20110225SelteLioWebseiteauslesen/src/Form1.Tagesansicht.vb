@@ -68,10 +68,6 @@ Partial Public Class Form1
         Dim monatsertrag_I1 As Double = 0
         Dim monatsertrag_I2 As Double = 0
 
-        Dim tag_H As Double = 0
-        Dim tag_I1 As Double = 0
-        Dim tag_I2 As Double = 0
-
         Dim vz_H As Double = 0
         Dim vz_I1 As Double = 0
         Dim vz_I2 As Double = 0
